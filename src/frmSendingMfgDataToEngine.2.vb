@@ -2,7 +2,7 @@ Partial Public Class frmSendingMfgDataToEngine
     Inherits System.Windows.Forms.Form
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, _
-                                ByVal e As System.EventArgs)
+                                ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Close raises FormClosing, so this path gets the same confirmation, port close and parent
         ' re-enable.
         Me.Close()

@@ -6,7 +6,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
     ''' Closing goes through the FormClosing handler, so the user is still asked to confirm unless
     ''' the state is CANCEL_STATE.
     ''' </summary>
-    Private Sub btnCancel_Click(sender As Object, e As EventArgs)
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 #End Region

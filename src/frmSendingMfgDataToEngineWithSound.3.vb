@@ -9,7 +9,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
     ''' end. A state that leaves m_PresentState unchanged therefore runs again on the next tick. The
     ''' Static locals keep their values from tick to tick for the life of this form.
     ''' </summary>
-    Private Sub tmrStateMachine_Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tmrStateMachine_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrStateMachine.Tick
         ' charIndex and endCharIndex are positions in m_MELMEZASoundFileAccess.m_dataCharSet.
         ' PREP_FOR_GET_PORTS_STATE sets both back to 0.
         Static charIndex As Integer = 0

@@ -220,7 +220,7 @@ Partial Public Class frmSendingSNToEngineFromFile
         Me.txtDSPFilename.Text = My.Settings.MfgDataDspCodeFilename
     End Sub
 
-    Private Sub btnReadDataFromEngine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnReadDataFromEngine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetDataFromEngine.Click
 
         m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
         Me.tmrReadBackStateMachine.Enabled = True
@@ -230,7 +230,7 @@ Partial Public Class frmSendingSNToEngineFromFile
     End Sub
 
 
-    Private Sub btnStartTIUSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnStartTIUSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartTIUSearch.Click, btnLoadFile.Click
         Dim file As System.IO.StreamReader
         Dim lineNumber As Integer = 0
         Dim nextLine As String
@@ -385,7 +385,7 @@ Partial Public Class frmSendingSNToEngineFromFile
 
     End Function
 
-    Private Sub lnkDetails_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkDetails_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetails.LinkClicked
         If clbStatus.Visible = True Then
             clbStatus.Visible = False
         Else
@@ -393,7 +393,7 @@ Partial Public Class frmSendingSNToEngineFromFile
         End If
     End Sub
 
-    Private Sub btnSendDataToEngine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSendDataToEngine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendDataToEngine.Click
         Me.m_readBackFromSending = True
         m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
         ' Stops the read-back timer so only the send timer drives m_PresentState.

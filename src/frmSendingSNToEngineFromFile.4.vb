@@ -12,7 +12,7 @@ Partial Public Class frmSendingSNToEngineFromFile
     ''' on the next tick. Static locals keep their values across ticks for this form instance. Only
     ''' the steps that reset them clear them.
     ''' </summary>
-    Private Sub tmrSendDataStateMachine_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmrSendDataStateMachine_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSendDataStateMachine.Tick
         Static writeOffset As Integer = 0 'block offset
         Static writeEndOffset As Integer = 0 'end count
         ' -1 means no port has been picked yet. The first pick is then the last port in the list.
