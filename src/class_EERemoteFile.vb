@@ -27,8 +27,8 @@ Public Class class_EERemoteFile
             numRecords = 0 'Set records to be used, 0 is skipped, else assign next number to record read
 
             m_dataString = My.Computer.FileSystem.ReadAllText(FileName)
-            ' Both line-end characters become separators, so a CR LF pair leaves an empty element
-            ' between them, which fails the length check.
+            ' A CR LF pair becomes one separator, then a lone LF or CR does.
+            m_dataString = Replace(m_dataString, vbCrLf, ",")
             m_dataString = Replace(m_dataString, vbLf, ",")
             m_dataString = Replace(m_dataString, vbCr, ",")
             m_dataRecords = m_dataString.Split(Delim, StringSplitOptions.None)

@@ -610,7 +610,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 
                     ' A file that does not fit or does not match sends the user back to file
                     ' selection with the file labels cleared, instead of cancelling.
-                    If m_MELMEZASoundFileAccess.m_fileMemorySize > m_EngineSerialPortAccess.m_engineMemorySize Then
+                    If Val(m_MELMEZASoundFileAccess.m_fileMemorySize) > Val(m_EngineSerialPortAccess.m_engineMemorySize) Then
                         MsgBox("Critical Error. Unable to continue." & vbNewLine & vbNewLine & _
                                "The selected Sound File size (" & m_MELMEZASoundFileAccess.m_fileMemorySize & ") is not compatable " & vbNewLine & _
                                "with the Engine memory size (" & m_EngineSerialPortAccess.m_engineMemorySize & ")." & vbNewLine & vbNewLine & _

@@ -1,0 +1,110 @@
+Imports System.IO
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A socat pseudo-terminal pair: the program's end (ProgramPort) and the far end (DevicePort),
+''' optionally with the TIU stand-in answering on the far end.
+''' </summary>
+Public Class PtyPair
+    Implements IDisposable
+
+    Public ProgramPort As String
+    Public DevicePort As String
+    Private m_processes As New List(Of Process)
+
+    Public Sub New(Optional ByVal standInArgs As String = Nothing)
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        ProgramPort = Path.Combine(folder, "program")
+        DevicePort = Path.Combine(folder, "device")
+        Start("socat", "pty,link=" & ProgramPort & ",raw,echo=0 pty,link=" & DevicePort & ",raw,echo=0")
+        Pump(Function() File.Exists(ProgramPort) And File.Exists(DevicePort), 5)
+        If standInArgs IsNot Nothing Then
+            Start("mono", Path.Combine(RepoFolder(), "stubs/bin/Debug/net48/TIUStandIn.exe") & " " & DevicePort & " " & standInArgs)
+            Threading.Thread.Sleep(1500)
+        End If
+        My.Settings.ComPort = ProgramPort
+    End Sub
+
+    Private Sub Start(ByVal program As String, ByVal arguments As String)
+        Dim info As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False}
+        m_processes.Add(Process.Start(info))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each running As Process In m_processes
+            If Not running.HasExited Then running.Kill()
+        Next
+    End Sub
+
+    Public Shared Function RepoFolder() As String
+        Dim folder As String = Path.GetDirectoryName(GetType(PtyPair).Assembly.Location)
+        Do Until Directory.Exists(Path.Combine(folder, "stubs"))
+            folder = Path.GetDirectoryName(folder)
+        Loop
+        Return folder
+    End Function
+End Class
+
+Public Module TestHelpers
+
+    ''' <summary>
+    ''' Runs the form's message loop until done is true; False when the time runs out first.
+    ''' </summary>
+    Public Function Pump(ByVal done As Func(Of Boolean), ByVal seconds As Integer) As Boolean
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do Until done()
+            If Now > limit Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(2)
+        Loop
+        Return True
+    End Function
+
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+End Module
+
+''' <summary>
+''' Answers the program's message boxes while it runs: presses the first of the given buttons that
+''' the box has, and keeps each box's text.
+''' </summary>
+Public Class MessageBoxAnswerer
+    Implements IDisposable
+
+    Public Texts As New List(Of String)
+    Private m_answers() As String
+    Private WithEvents m_timer As New Timer With {.Interval = 50}
+
+    Public Sub New(ByVal ParamArray answers() As String)
+        m_answers = answers
+        m_timer.Start()
+    End Sub
+
+    Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_timer.Tick
+        For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If box.GetType().Name <> "MessageBoxForm" OrElse Not box.Visible Then Continue For
+            Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Texts.Add(CStr(text.GetValue(box)))
+            For Each answer As String In m_answers
+                Dim button As Button = box.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = answer)
+                If button IsNot Nothing Then
+                    button.PerformClick()
+                    Exit For
+                End If
+            Next
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_timer.Stop()
+    End Sub
+End Class
