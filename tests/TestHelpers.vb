@@ -40,7 +40,7 @@ Public Class PtyPair
     End Sub
 
     Public Shared Function RepoFolder() As String
-        Dim folder As String = Path.GetDirectoryName(GetType(PtyPair).Assembly.Location)
+        Dim folder As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(folder, "stubs"))
             folder = Path.GetDirectoryName(folder)
         Loop
