@@ -1,0 +1,25 @@
+Public Class CommunicationWindowTests
+
+    <Fact>
+    Public Sub UnlockThenWriteAndReadBack()
+        Using tiu As New PtyPair("--locked")
+            Dim window As New frmCommunicationWindow
+            window.Show()
+            Assert.True(Pump(Function() window.lblStatus.Text.StartsWith("Connected"), 10))
+            window.btnUnlock.PerformClick()
+            Assert.Matches("H3[0-9A-F]{8} okay$", window.txtReceive.Text)
+            window.btnK004000.PerformClick()
+            Pump(Function() window.txtReceive.Text.EndsWith("K004000 okay" & vbCrLf), 5)
+            window.btnW004000000010.PerformClick()
+            Pump(Function() window.txtReceive.Text.EndsWith("W004000000010 okay" & vbCrLf), 5)
+            window.btnSendData.PerformClick()
+            Pump(Function() window.txtReceive.Text.EndsWith("Wrote 16 okay" & vbCrLf), 5)
+            window.btnR004000000100.PerformClick()
+            Assert.True(Pump(Function() window.txtReceive.Text.Contains("00112233445566778899AABBCCDDEEFFFFFF"), 5), window.txtReceive.Text)
+            Using answerer As New MessageBoxAnswerer("Yes")
+                window.Close()
+            End Using
+        End Using
+    End Sub
+
+End Class
