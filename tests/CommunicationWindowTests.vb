@@ -1,3 +1,5 @@
+Imports System.IO.Ports
+
 Public Class CommunicationWindowTests
 
     <Fact>
@@ -16,6 +18,28 @@ Public Class CommunicationWindowTests
             Pump(Function() window.txtReceive.Text.EndsWith("Wrote 16 okay" & vbCrLf), 5)
             window.btnR004000000100.PerformClick()
             Assert.True(Pump(Function() window.txtReceive.Text.Contains("00112233445566778899AABBCCDDEEFFFFFF"), 5), window.txtReceive.Text)
+            Using answerer As New MessageBoxAnswerer("Yes")
+                window.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnlockRefusesAReplyWithAnotherPassword()
+        Using pair As New PtyPair(), peer As New SerialPort(pair.DevicePort, 57600)
+            peer.Open()
+            Dim tiu As Threading.Tasks.Task = Threading.Tasks.Task.Run(
+                Sub()
+                    peer.ReadLine()
+                    peer.Write("H2 1234 okay" & vbCrLf)
+                    peer.ReadLine()
+                    peer.Write("H300000000 okay" & vbCrLf)
+                End Sub)
+            Dim window As New frmCommunicationWindow
+            window.Show()
+            Assert.True(Pump(Function() window.lblStatus.Text.StartsWith("Connected"), 10))
+            Assert.Throws(Of ApplicationException)(Sub() window.btnUnlock.PerformClick())
+            Assert.EndsWith("H300000000 okay", window.txtReceive.Text)
             Using answerer As New MessageBoxAnswerer("Yes")
                 window.Close()
             End Using
