@@ -68,6 +68,8 @@ Partial Public Class frmSendingSNToEngineFromFile
                 txtPCName.Text = Mid$(loaderData, 9, 16).Trim
                 txtLoaderVersion.Text = Mid$(loaderData, 25, 8).Trim
                 txtTIUAddress.Text = Mid$(loaderData, 33, 4)
+                ' Only a dealer's load writes the loader record; erased flash reads as FF.
+                GroupBox1.Visible = (loaderData.Trim(ChrW(255)) <> "")
                 m_PresentState = STATE_MACHINE.RESTORE_VOLUME_STATE
 
             Case STATE_MACHINE.RESTORE_VOLUME_STATE
