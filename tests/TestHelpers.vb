@@ -108,3 +108,36 @@ Public Class MessageBoxAnswerer
         m_timer.Stop()
     End Sub
 End Class
+
+''' <summary>
+''' Answers the program's file dialog with a file, as a person would type its name and press Open.
+''' </summary>
+Public Class FileDialogAnswerer
+    Implements IDisposable
+
+    Private m_dialog As FileDialog
+    Private m_fileName As String
+    Private WithEvents m_timer As New Timer With {.Interval = 100}
+
+    Public Sub New(ByVal dialog As FileDialog, ByVal fileName As String)
+        m_dialog = dialog
+        m_fileName = fileName
+        m_timer.Start()
+    End Sub
+
+    Private Function Field(ByVal owner As Object, ByVal type As Type, ByVal name As String) As Object
+        Return type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+    End Function
+
+    Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_timer.Tick
+        Dim form As Form = CType(Field(m_dialog, GetType(CommonDialog), "form"), Form)
+        If form IsNot Nothing AndAlso form.Visible Then
+            CType(Field(m_dialog, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = m_fileName
+            CType(Field(m_dialog, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_timer.Stop()
+    End Sub
+End Class
