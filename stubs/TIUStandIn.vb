@@ -7,7 +7,8 @@ Imports System.IO.Ports
 ''' sector to FF, W clears bits as flash does, R reads), its EE words, and the TIU's lock, which H3
 ''' opens with class_TIUPassword's rule.
 ''' Usage: TIUStandIn.exe PORT [--type 5V|3V|HOS|PS3] [--memory MB] [--locked] [--engines N]
-'''        [--quality PERCENT] [--no-long] [--no-extended]
+'''        [--quality PERCENT] [--no-long] [--no-extended] [--weak-sector N]
+''' A weak sector keeps nothing of its first write, as a flash sector that needs a second pass.
 ''' </summary>
 Module TIUStandIn
 
@@ -31,6 +32,8 @@ Module TIUStandIn
     Private m_writeChars As Integer = 0
     Private m_writeCount As Integer
     Private m_nibble As String = ""
+    Private m_weakSector As Integer = -1
+    Private m_dropWrite As Boolean = False
 
     Sub Main(ByVal args() As String)
         Dim line As String = ""
@@ -45,6 +48,7 @@ Module TIUStandIn
                 Case "--quality" : i += 1 : m_quality = CInt(args(i))
                 Case "--no-long" : m_longAddress = False
                 Case "--no-extended" : m_extendedAddress = False
+                Case "--weak-sector" : i += 1 : m_weakSector = CInt(args(i))
             End Select
         Next i
         ReDim m_flash(m_memoryMB * &H100000 - 1)
@@ -80,7 +84,7 @@ Module TIUStandIn
             m_nibble &= Char.ToUpper(c)
             m_writeChars -= 1
             If m_nibble.Length = 2 Then
-                m_flash(m_writeAddress) = m_flash(m_writeAddress) And CByte(Convert.ToInt32(m_nibble, 16))
+                If Not m_dropWrite Then m_flash(m_writeAddress) = m_flash(m_writeAddress) And CByte(Convert.ToInt32(m_nibble, 16))
                 m_writeAddress += 1
                 m_nibble = ""
             End If
@@ -152,6 +156,8 @@ Module TIUStandIn
                             m_writeAddress = address
                             m_writeCount = count
                             m_writeChars = count * 2
+                            m_dropWrite = m_weakSector >= 0 AndAlso address = m_sectorMap.ConvertSectorToAddress(m_weakSector)
+                            If m_dropWrite Then m_weakSector = -1
                             Return command & " okay"
                         End If
                         For i = address To address + count - 1
