@@ -32,9 +32,9 @@ Public Class class_EERemoteFile
             m_dataString = Replace(m_dataString, vbLf, ",")
             m_dataString = Replace(m_dataString, vbCr, ",")
             m_dataRecords = m_dataString.Split(Delim, StringSplitOptions.None)
-            ' Whatever follows the last separator is replaced by a valid all-'F' record, so the
-            ' empty piece left by a trailing newline does not fail.
-            m_dataRecords(m_dataRecords.Length - 1) = "FFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFF"
+            ' The empty piece left by a trailing newline is replaced by a valid all-'F' record, so
+            ' it does not fail; a last record with no newline after it is kept.
+            If m_dataRecords(m_dataRecords.Length - 1) = "" Then m_dataRecords(m_dataRecords.Length - 1) = "FFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFF"
 
             'Parse record(s) and validate data values
             For Each Record In m_dataRecords
@@ -48,9 +48,9 @@ Public Class class_EERemoteFile
                 Else
 
                     For i = 0 To Record.Length - 1
-                        ' Characters are compared by code value, so lowercase hex letters are
-                        ' rejected.
-                        If ((Record.Chars(i) < "0"c) Or (Record.Chars(i) > "F"c)) Then
+                        ' Characters are compared by code value, so lowercase hex letters and the
+                        ' punctuation between "9" and "A" are rejected.
+                        If ((Record.Chars(i) < "0"c) Or (Record.Chars(i) > "F"c) Or ((Record.Chars(i) > "9"c) And (Record.Chars(i) < "A"c))) Then
                             Throw New ApplicationException("Application Error #2" & vbCrLf & _
                                                            "Remote EE Data File format incorrect." & vbCrLf & _
                                                            "Record (" & numRecords.ToString & ") : " & Record)

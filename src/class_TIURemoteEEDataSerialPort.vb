@@ -147,9 +147,12 @@ Public Class class_TIURemoteEEDataSerialPort
         m_comPort.ReadTimeout = 500
 
         Try
-            ' One Read returns only what has arrived so far, so a block that arrives in pieces is
-            ' reported as a size mismatch and not reassembled.
-            replyCount = m_comPort.Read(reply, 0, BlockSize) 'This line gets all serial port data in one call
+            ' One Read returns only what has arrived so far, so the reads go on until the block is
+            ' whole or one of them times out.
+            replyCount = m_comPort.Read(reply, 0, BlockSize)
+            Do While replyCount < BlockSize
+                replyCount += m_comPort.Read(reply, replyCount, BlockSize - replyCount)
+            Loop
 
             If replyCount = BlockSize Then
                 For i = 0 To 3

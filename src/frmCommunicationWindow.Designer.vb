@@ -111,6 +111,7 @@ Partial Class frmCommunicationWindow
         'SerialPortAccess
         '
         Me.SerialPortAccess.BaudRate = 57600
+        Me.SerialPortAccess.ReadTimeout = 500
         '
         'Label4
         '

@@ -70,10 +70,11 @@ Public Class frmCommunicationWindow
                 Me.Update()
 
                 Try
-                    ' ReadExisting returns only what is already buffered and does not wait. Read
-                    ' errors are dropped and the next tick reads again.
+                    ' ReadExisting returns only what is already buffered and does not wait. A read
+                    ' error is shown; Retry reads again on the next tick.
                     txtReceive.Text &= Me.SerialPortAccess.ReadExisting
                 Catch ex As Exception
+                    ErrorBox("Unable to read the serial port." & vbCrLf & ex.Message, True)
                 End Try
 
             Case STATE_MACHINE.CANCEL_STATE
@@ -173,7 +174,8 @@ Public Class frmCommunicationWindow
                 txtSend.Text &= "H2" & Chr(13) & Chr(10)
 
 
-                ' ReadLine blocks the UI thread until a NewLine arrives or ReadTimeout expires.
+                ' ReadLine blocks the UI thread until a NewLine arrives or ReadTimeout (500 ms)
+                ' expires.
                 ' The reply is added to txtReceive with no line break.
                 instring = SerialPortAccess.ReadLine().Trim()
                 txtReceive.Text &= instring
@@ -214,9 +216,8 @@ Public Class frmCommunicationWindow
                 End If
 
             Catch Except As SystemException
-                ' Port failures, such as a closed port or a ReadLine timeout, are rethrown as
-                ' ApplicationException carrying the original message.
-                Throw New ApplicationException("System Error" + Except.Message)
+                ' Port failures, such as a closed port or a ReadLine timeout, are shown in a box.
+                MsgBox("System Error" & vbCrLf & Except.Message, MsgBoxStyle.Exclamation)
             End Try
 
         End If

@@ -741,11 +741,11 @@ Partial Public Class frmSendingMfgDataToEngine
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 lblPowerWarning.Visible = False
-                ' The state moves on before the log write, so the write is tried only once. A
-                ' failure only lowers the retry count, and completion goes on.
-                m_PresentState = STATE_MACHINE.SET_SCS_MODE_3RD_TIME_STATE
+                ' The state moves on only after the log write, so a failed write is tried again
+                ' and the third failure shows the error.
                 Try
                     WriteMfgData()
+                    m_PresentState = STATE_MACHINE.SET_SCS_MODE_3RD_TIME_STATE
 
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message

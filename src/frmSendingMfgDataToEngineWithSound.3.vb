@@ -834,8 +834,9 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_stateRetryCount -= 1
                     If (m_stateRetryCount <= 0) Then
                         ' Boiler read failures are tolerated. After the third one the load carries
-                        ' on with the flash EIS read, and the boiler fields keep whatever value
-                        ' they had.
+                        ' on with the flash EIS read, with its own three tries, and the boiler
+                        ' fields keep whatever value they had.
+                        m_stateRetryCount = 3
                         m_PresentState = STATE_MACHINE.READ_EIS_FIELD_STATE
                     End If
                 End Try
@@ -1103,7 +1104,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' length is a multiple of BLOCK_SIZE.
                     m_EngineSerialPortAccess.m_comPort.Write(m_MELMEZASoundFileAccess.m_dataCharSet, charIndex, BLOCK_SIZE)
                 Catch ex As Exception
-                    ErrorBox(m_errorMsg, True)
+                    ErrorBox(m_errorMsg & vbNewLine & ex.Message, True)
                 End Try
 
                 charIndex += BLOCK_SIZE
@@ -1136,6 +1137,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 
                 Catch ex As Exception
                     Me.UseWaitCursor = False
+                    m_errorMsg &= vbNewLine & "Retry count of : " & m_stateRetryCount.ToString & vbNewLine & ex.Message
                     m_stateRetryCount -= 1
                     If (m_stateRetryCount <= 0) Then
                         ' Three failed reads of the write response use up one of this sector's
@@ -1200,7 +1202,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                             ErrorBox(m_errorMsg, True)
                         Else
                             'Reset the both proress bars to restart the program and erase.
-                            pbSendData.Value = 0
+                            pbSendData.Value = pbSendData.Minimum
                             pbSendDataTotal.Value = CType((pbSendDataTotal.Maximum / 2) - 1, Integer)
                             m_errorMsg = ""
                             m_stateRetryCount = 3
@@ -1473,11 +1475,10 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Me.Update()
                 lblPowerWarning.Visible = False
 
-                'Goto next state
-                m_PresentState = STATE_MACHINE.COMPLETE_STATE
-
                 Try
                     WriteMfgData()
+                    'Goto next state
+                    m_PresentState = STATE_MACHINE.COMPLETE_STATE
                 Catch ex As Exception
                     m_errorMsg &= vbNewLine & "Retry count of : " & m_stateRetryCount.ToString & vbNewLine & ex.Message
                     m_stateRetryCount -= 1

@@ -235,7 +235,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
             strNewMFGData &= txtEngineName.Text.Trim & Chr(&H9)
             strNewMFGData &= txtPCBRevData.Text.Trim & Chr(&H9)
             strNewMFGData &= txtSoundFilename.Text.Trim & Chr(&H9)
-            strNewMFGData &= Str(Now.Year) & "/" & Str(Now.Month).Trim().PadLeft(2, "0") & "/" & Str(Now.Day).Trim().PadLeft(2, "0") + Chr(&H9)
+            strNewMFGData &= Str(Now.Year).Trim() & "/" & Str(Now.Month).Trim().PadLeft(2, "0") & "/" & Str(Now.Day).Trim().PadLeft(2, "0") + Chr(&H9)
             strNewMFGData &= txtDSPFilename.Text.Trim & Chr(&H9)
             strNewMFGData &= txtCustomerName.Text.Trim & Chr(&H9)
             strNewMFGData &= txtAddress1.Text.Trim & Chr(&H9)

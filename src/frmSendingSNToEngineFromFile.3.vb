@@ -253,6 +253,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                         ' The first line that fails stops loading, and the form stays on the
                         ' instructions panel.
                         If ParseSNFile(lineNumber, nextLine) = False Then
+                            file.Close()
                             MsgBox("Critical Error. Unable to continue." & vbCrLf & "The system parser detected an error in the serial number file." & vbCrLf & vbCrLf & "File : " & Me.dlgOpenSerialNumberFile.FileName & vbCrLf & "Line : " & lineNumber.ToString & vbCrLf & "Read : " & nextLine, MsgBoxStyle.Critical)
                             Exit Sub
                         End If
@@ -280,6 +281,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     Me.btnSendDataToEngine.Visible = True
 
                 Catch ex As Exception
+                    If file IsNot Nothing Then file.Close()
                     MsgBox("Critical Error. Unable to continue." & vbCrLf & "The system cannot open the serial number file.", MsgBoxStyle.Critical)
                     Exit Sub
 

@@ -682,6 +682,15 @@ Partial Class frmSendingSNToEngineFromFile
         Me.Label6.TabIndex = 7
         Me.Label6.Text = "4) Remove all the other Engines from the track."
         '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(8, 96)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(325, 13)
+        Me.Label5.TabIndex = 6
+        Me.Label5.Text = "3) Place the Engine you wish to send the Sound file to on the track."
+        '
         'btnCancel
         '
         Me.btnCancel.BackColor = System.Drawing.SystemColors.ButtonFace

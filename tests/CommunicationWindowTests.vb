@@ -25,11 +25,14 @@ Public Class CommunicationWindowTests
     End Sub
 
     <Fact>
-    Public Sub UnlockRefusesAReplyWithAnotherPassword()
+    Public Sub UnlockRefusesAReplyWithAnotherPasswordOrALateOne()
         Using pair As New PtyPair(), peer As New SerialPort(pair.DevicePort, 57600)
             peer.Open()
             Dim tiu As Threading.Tasks.Task = Threading.Tasks.Task.Run(
                 Sub()
+                    peer.ReadLine()
+                    Threading.Thread.Sleep(2000)
+                    peer.Write("H2 1234 okay" & vbCrLf)
                     peer.ReadLine()
                     peer.Write("H2 1234 okay" & vbCrLf)
                     peer.ReadLine()
@@ -38,6 +41,12 @@ Public Class CommunicationWindowTests
             Dim window As New frmCommunicationWindow
             window.Show()
             Assert.True(Pump(Function() window.lblStatus.Text.StartsWith("Connected"), 10))
+            ' No answer in time is shown in a box, and the late answer is read as any other text.
+            Using answerer As New MessageBoxAnswerer("OK")
+                window.btnUnlock.PerformClick()
+                Assert.StartsWith("System Error", answerer.Texts.Single())
+            End Using
+            Assert.True(Pump(Function() window.txtReceive.Text.EndsWith("H2 1234 okay" & vbCrLf), 5))
             Assert.Throws(Of ApplicationException)(Sub() window.btnUnlock.PerformClick())
             Assert.EndsWith("H300000000 okay", window.txtReceive.Text)
             Using answerer As New MessageBoxAnswerer("Yes")

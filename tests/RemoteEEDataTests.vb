@@ -75,6 +75,14 @@ Public Class RemoteEEDataTests
         Assert.StartsWith("Application Error #3", Assert.Throws(Of ApplicationException)(Sub() m_remote.ReadDataBlock(48, 37)).Message)
         Send(Block("FFFF", "F"c))
         Assert.Equal(-1, m_remote.ReadDataBlock(64, 37))
+        ' A block that is still arriving when the read starts is waited for.
+        Dim late As Task = Task.Run(Sub()
+                                        Threading.Thread.Sleep(200)
+                                        m_peer.Write(Block("0050", "D"c), 20, 17)
+                                    End Sub)
+        m_peer.Write(Block("0050", "D"c), 0, 20)
+        Assert.Equal(80, m_remote.ReadDataBlock(80, 37))
+        late.Wait()
     End Sub
 
     <Fact>
@@ -111,6 +119,10 @@ Public Class RemoteEEDataTests
         File.WriteAllText(name, File.ReadAllText(name).Replace(vbCr, vbCrLf))
         remote.ConvertFile(name)
         Assert.Equal(4, remote.m_dataRecords.Length)
+        ' A last record with no line break after it is kept as it is.
+        File.WriteAllText(name, File.ReadAllText(name).TrimEnd())
+        remote.ConvertFile(name)
+        Assert.Equal("0040" & New String("A"c, 32), remote.m_dataRecords(2))
         File.WriteAllText(name, File.ReadAllText(name).Replace("0040AA", "0040aA"))
         Assert.Contains("Record (3)", Assert.Throws(Of ApplicationException)(Sub() remote.ConvertFile(name)).Message)
     End Sub

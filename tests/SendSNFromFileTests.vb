@@ -41,6 +41,18 @@ Public Class SendSNFromFileTests
     End Sub
 
     <Fact>
+    Public Sub ALogThatCannotBeWrittenIsReportedNotCompleted()
+        Using answerer As New MessageBoxAnswerer("Cancel")
+            Dim screen As New frmSendingSNToEngineFromFile
+            ' A folder in place of the serial number file, so the append throws each time.
+            screen.dlgOpenSerialNumberFile.FileName = Path.GetTempPath()
+            RunState(screen, "tmrSendDataStateMachine_Tick", "APPEND_TO_FILE_STATE", 3)
+            screen.Dispose()
+            Assert.Contains("APPEND_TO_FILE_STATE", answerer.Texts.Single())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AFileWithAWrongFirstLineIsRefused()
         Dim screen As New frmSendingSNToEngineFromFile
         screen.dlgOpenSerialNumberFile.FileName = Path.GetTempFileName()

@@ -41,6 +41,22 @@ Public Class SendSerialNumberDataTests
     End Sub
 
     <Fact>
+    Public Sub ALogThatCannotBeWrittenIsReportedNotCompleted()
+        ' A folder in place of the dealer's log file, so the append throws each time.
+        Dim folder As String = Path.Combine(Windows.Forms.Application.StartupPath, "D66.txt")
+        My.Settings.DealerNumber = "D66"
+        Directory.CreateDirectory(folder)
+        For Each screen As Form In {New frmSendingMfgDataToEngine, New frmSendingMfgDataToEngineWithSound}
+            Using answerer As New MessageBoxAnswerer("Cancel")
+                RunState(screen, "tmrStateMachine_Tick", "APPEND_TO_FILE_STATE", 3)
+                screen.Dispose()
+                Assert.Contains("APPEND_TO_FILE_STATE", answerer.Texts.Single())
+            End Using
+        Next
+        Directory.Delete(folder)
+    End Sub
+
+    <Fact>
     Public Sub OKListsEveryMissingEntry()
         Using answerer As New MessageBoxAnswerer("OK")
             Dim screen As frmSendingMfgDataToEngine = FilledForm()

@@ -28,7 +28,7 @@ Public Class SendWithSoundFileTests
         My.Settings.DealerNumber = "D77"
         My.Settings.LastSerialNumber = "41"
         My.Settings.DealerVersion = False
-        Using tiu As New PtyPair("--type 5V --memory 1")
+        Using tiu As New PtyPair("--type 5V --memory 1 --weak-sector 3")
             engine.m_comPort.PortName = tiu.ProgramPort
             engine.m_comPort.Open()
             engine.EraseAndVerifySector(0)
@@ -55,7 +55,8 @@ Public Class SendWithSoundFileTests
             engine.ReadDataString(0, &H18000, flash)
             engine.m_comPort.Close()
         End Using
-        ' Everything is the file's but the engine's odometer and chrono, the new SN record and the checksum.
+        ' Sector 3 keeps nothing of its first write, so it takes a second pass. Everything is the
+        ' file's but the engine's odometer and chrono, the new SN record and the checksum.
         For i As Integer = 0 To file.Length - 1
             If (i < 7616 Or i >= 7634 + 262) And i < 16382 Or i >= 16384 Then Assert.True(file(i) = AscW(flash(i)), "byte " & i.ToString)
         Next

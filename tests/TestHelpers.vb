@@ -67,6 +67,17 @@ Public Module TestHelpers
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' Puts a screen's state machine in the named state and runs its tick the given times.
+    ''' </summary>
+    Public Sub RunState(ByVal screen As Form, ByVal tick As String, ByVal state As String, ByVal ticks As Integer)
+        Dim present As FieldInfo = screen.GetType().GetField("m_PresentState", BindingFlags.NonPublic Or BindingFlags.Instance)
+        present.SetValue(screen, [Enum].Parse(present.FieldType, state))
+        For i As Integer = 1 To ticks
+            CallPrivate(screen, tick, Nothing, EventArgs.Empty)
+        Next
+    End Sub
+
     Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
