@@ -47,8 +47,7 @@ Public Class frmCommunicationWindow
             Case STATE_MACHINE.OPEN_PORT_STATE
                 ' The port name is read from settings on every attempt, so a Retry after the
                 ' setting changes uses the new port.
-                Dim portNumber = My.Settings.ComPort
-                Me.SerialPortAccess.PortName = portNumber
+                Me.SerialPortAccess.PortName = My.Settings.ComPort
                 Me.SerialPortAccess.BaudRate = 57600
                 ' "N, 8, 1" is only display text. It matches SerialPort's defaults (no parity, 8
                 ' data bits, one stop bit), which are not set here.
@@ -226,11 +225,10 @@ Public Class frmCommunicationWindow
     End Sub
 
     ''' <summary>
-    ''' This method is bound to btnK004000 and sends K004000. The method name does not match the
-    ''' command. The same pattern follows for each fixed command: flush input, send the command with
+    ''' Each fixed command button follows the same pattern: flush input, send the command with
     ''' vbCr plus WriteLine's LF (CR LF on the wire), and log it to txtSend.
     ''' </summary>
-    Private Sub btnK000000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnK004000.Click
+    Private Sub btnK004000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnK004000.Click
         If SerialPortAccess.IsOpen Then
             Try
                 SerialPortAccess.ReadExisting()
@@ -242,7 +240,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnR000000000100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnR004000000100.Click
+    Private Sub btnR004000000100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnR004000000100.Click
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -339,7 +337,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnW000009000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnW000008000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -352,7 +350,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnW000019000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnW000018000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -365,7 +363,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnW000029000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnW000028000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -378,7 +376,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnW000039000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnW000038000008_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -391,7 +389,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnW000000000010_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnW004000000010.Click
+    Private Sub btnW004000000010_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnW004000000010.Click
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -469,7 +467,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnR000000100000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnR000000010000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try
@@ -482,7 +480,7 @@ Public Class frmCommunicationWindow
         End If
     End Sub
 
-    Private Sub btnR020000100000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnR020000010000_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If SerialPortAccess.IsOpen Then
 
             Try

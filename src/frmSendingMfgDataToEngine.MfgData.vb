@@ -53,7 +53,7 @@ Partial Public Class frmSendingMfgDataToEngine
         CANCEL_STATE
     End Enum
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetails.LinkClicked
+    Private Sub lnkDetails_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetails.LinkClicked
         If clbStatus.Visible = True Then
             clbStatus.Visible = False
         Else

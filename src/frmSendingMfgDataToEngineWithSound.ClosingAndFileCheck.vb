@@ -12,7 +12,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 #End Region
 
 #Region "Form Closing- Shutdown serial Ports"
-    Private Sub frmSendingMfgDataToEngine_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSendingMfgDataToEngineWithSound_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' No prompt appears in CANCEL_STATE. No is the default button, so pressing Enter keeps the
         ' form open.
