@@ -155,7 +155,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     m_errorMsg = ""
                     ' Each step starts with 3 attempts. The count is only set back to 3 when a
                     ' step succeeds.
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.CHECK_FOR_ENGINES_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -182,7 +182,7 @@ Partial Public Class frmSendingMfgDataToEngine
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                     Else
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         lblEngineState.Text = "Found"
                         ' The shown address is one less than the internal value when that value is
                         ' above 1. For example, internal 5 shows 4, and 1 shows 1.
@@ -208,7 +208,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     ' "y5" while the label reads 4.
                     m_EngineSerialPortAccess.SendAndResponseLine("y" & m_engineAddress, " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_SCS_MODE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -225,7 +225,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SetSCSMode()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_THROTTLE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -244,7 +244,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     ' gets its own 3 attempts.
                     m_EngineSerialPortAccess.SendAndResponseLine("s0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_VOLUME_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -261,7 +261,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("v0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_LIGHTS_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -278,7 +278,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("aa0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_QUALITY_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -298,7 +298,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     ' again after the message; it does not cancel.
                     If qualityLevel >= 95 Then
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
 
                         m_PresentState = STATE_MACHINE.GET_ENGINE_TYPE_STATE
                     Else
@@ -306,7 +306,7 @@ Partial Public Class frmSendingMfgDataToEngine
 
 
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
                     End If
                 Catch ex As Exception
@@ -324,7 +324,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.GetEngineType()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
                     m_PresentState = STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
                 Catch ex As Exception
@@ -342,7 +342,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.TIULongAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
                 Catch ex As Exception
@@ -359,7 +359,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.TIUExtendedAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -377,7 +377,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
                     lblEngineMemory.Text = m_EngineSerialPortAccess.m_engineMemorySize
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.PREP_FOR_READ_DATA_STATE
                 Catch ex As Exception
@@ -395,7 +395,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 lblPowerWarning.Visible = True
                 lblLoadTime.Text = "2 MINUTES."
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
                 lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.PREP_FOR_DATA_READ_STATE
 
@@ -442,7 +442,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     End If
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
                     m_stateRetryCount = m_stateRetryCount - 1
@@ -460,7 +460,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     ' removes what the merged data is built from.
                     MergeMfgData()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -479,7 +479,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     ' SET_NORMAL_PROGRAMMING_MODE_STATE sends "Lc" after the verify.
                     m_EngineSerialPortAccess.SendAndResponseLine("Lf", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.PREP_FOR_ERASE_AND_WRITE_SECTOR_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -495,7 +495,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 ' Only sector 0 is erased, written and verified.
                 sectorNumber = 0
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
                 ' Gives 3 passes through erase, write and verify for the sector: it fails at 2 and
                 ' at 1 and retries, and reaches ErrorBox at 0.
                 sectorRetryCount = 3
@@ -510,7 +510,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     Me.Cursor = Cursors.WaitCursor
                     m_EngineSerialPortAccess.EraseAndVerifySector(sectorNumber)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -532,7 +532,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     Dim response As String = m_EngineSerialPortAccess.SendWriteSectorCommand(sectorNumber, m_EngineSerialPortAccess.m_byteCharArray, writeOffset, writeEndOffset, True)
                     If response = "Success" Then
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         m_PresentState = STATE_MACHINE.WRITE_SECTOR_DATA_STATE
                     End If
                 Catch ex As Exception
@@ -564,7 +564,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 ' write.
                 If writeOffset >= writeEndOffset Then
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.CHECK_WRITE_SECTOR_RESPONSE_STATE
                 End If
 
@@ -573,7 +573,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     Me.Cursor = Cursors.WaitCursor
                     m_EngineSerialPortAccess.CheckWriteSectorResponse()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
                     lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
                     Me.Update()
@@ -590,7 +590,7 @@ Partial Public Class frmSendingMfgDataToEngine
                             ErrorBox(m_errorMsg, True)
                         Else
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
                             pbSendData.Value = 0
                             ' Moves the total bar back to the end of the read phase. For example,
                             ' a maximum of 8193 gives CInt(4095.5), which rounds to even and gives
@@ -624,7 +624,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     m_EngineSerialPortAccess.VerifyWriteSector(sectorNumber, m_EngineSerialPortAccess.m_byteCharArray)
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.COMPLETE_ERASE_AND_WRITE_SECTOR_STATE
                 Catch ex As Exception
@@ -636,7 +636,7 @@ Partial Public Class frmSendingMfgDataToEngine
                             ErrorBox(m_errorMsg, True)
                         Else
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
                             pbSendData.Value = 0
                             pbSendDataTotal.Value = CInt((pbSendDataTotal.Maximum / 2) - 1)
                             ' This retry keeps the 1 ms interval set above, unlike the retry from
@@ -658,7 +658,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("Lc", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_VOLUME_HIGH_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -675,7 +675,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("v0100", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_HORN_OFF_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -692,7 +692,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("h0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_BELL_OFF_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -709,7 +709,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("b0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_TIU_SCAN_ENABLE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -726,7 +726,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("X1", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.APPEND_TO_FILE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -762,7 +762,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SetSCSMode()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SEND_STARTUP_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -779,7 +779,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("u4", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SEND_FEATURE_RESET_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -796,7 +796,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("F0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.COMPLETE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message

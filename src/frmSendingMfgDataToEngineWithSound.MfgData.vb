@@ -73,7 +73,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 m_PresentState = STATE_MACHINE.CANCEL_STATE
             Else
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
             End If
         Else
             ' An OK-only box always returns Ok, so a non-retry error always ends in CANCEL_STATE.

@@ -250,7 +250,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("X0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.CHECK_FOR_ENGINES_STATE
                 Catch ex As Exception
@@ -295,7 +295,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                     Else
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         lblEngineState.Text = "Found"
                         ' The display value is one less than the stored address when that is above
                         ' 1, otherwise the same: stored 5 shows 4, stored 1 shows 1. Commands to
@@ -324,7 +324,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("y" & m_engineAddress, " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_SCS_MODE_STATE
 
@@ -345,7 +345,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.SetSCSMode()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
 
                     m_PresentState = STATE_MACHINE.SET_THROTTLE_STATE
@@ -368,7 +368,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     'Set the throttle to off
                     m_EngineSerialPortAccess.SendAndResponseLine("s0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
 
                     m_PresentState = STATE_MACHINE.SET_VOLUME_STATE
@@ -391,7 +391,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     'Set the Volume to 0 which turns off the motor sound, throttle up, down & neutral, back up, horn & bell
                     m_EngineSerialPortAccess.SendAndResponseLine("v0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
 
                     m_PresentState = STATE_MACHINE.SET_LIGHTS_STATE
@@ -414,7 +414,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     'Set all the lights to off
                     m_EngineSerialPortAccess.SendAndResponseLine("aa0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_QUALITY_STATE
@@ -441,7 +441,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' reopening.
                     If quality >= 95 Then
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         'Goto next state
                         m_PresentState = STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
                     Else
@@ -450,7 +450,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                             "Try to improve the Engine on the track and retry.", _
                             CType(MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle))
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         'Goto next state
                         m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
                     End If
@@ -472,7 +472,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.TIULongAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
                 Catch ex As Exception
@@ -492,7 +492,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.TIUExtendedAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.GET_ENGINE_TYPE_STATE
                 Catch ex As Exception
@@ -512,7 +512,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.GetEngineType()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Update status box
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
 
@@ -603,7 +603,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.EngineMemorySize()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Update status box
                     lblEngineMemory.Text = m_EngineSerialPortAccess.m_engineMemorySize
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
@@ -664,7 +664,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' m_dataCharSet buffer that the sector writes send.
                     m_EngineSerialPortAccess.TransferMfgData(m_MELMEZASoundFileAccess.m_dataCharSet)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     If My.Settings.DealerVersion Then
                         'Goto next state
                         m_PresentState = STATE_MACHINE.DEALER_INSERT_LOADER_INFO_STATE
@@ -690,7 +690,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.InsertLoaderData(m_MELMEZASoundFileAccess.m_dataCharSet)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.TRANSFER_ODOMETER_DATA_STATE
                 Catch ex As Exception
@@ -712,7 +712,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.TransferOdometerData(m_MELMEZASoundFileAccess.m_dataCharSet)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.TRANSFER_CHRONOMETER_DATA_STATE
                 Catch ex As Exception
@@ -733,7 +733,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.TransferChronoData(m_MELMEZASoundFileAccess.m_dataCharSet)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.MERGE_NEW_MFG_DATA_STATE
                 Catch ex As Exception
@@ -754,7 +754,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     MergeMfgData()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     'Goto next state
                     m_PresentState = STATE_MACHINE.CALCULATE_CHECKSUM_STATE
@@ -780,7 +780,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' data, loader data, merge, PS3 bit) and before any sector is erased.
                     m_EngineSerialPortAccess.CalculateChecksumData(m_MELMEZASoundFileAccess.m_dataCharSet)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     If m_EngineSerialPortAccess.m_PS3 Then
 
@@ -823,7 +823,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.ReadEISFields(m_EngineSerialPortAccess.m_EIS_PRIMARY_BASE_ADDRESS, m_EngineSerialPortAccess.m_EIS_TPL_BOILER_FW)
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     'Goto next state
                     m_PresentState = STATE_MACHINE.READ_EIS_FIELD_STATE
@@ -836,7 +836,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         ' Boiler read failures are tolerated. After the third one the load carries
                         ' on with the flash EIS read, with its own three tries, and the boiler
                         ' fields keep whatever value they had.
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         m_PresentState = STATE_MACHINE.READ_EIS_FIELD_STATE
                     End If
                 End Try
@@ -853,7 +853,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.ReadEISFields(m_EngineSerialPortAccess.m_EIS_PRIMARY_BASE_ADDRESS, m_EngineSerialPortAccess.m_EIS_TPL_DSP)
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
@@ -881,7 +881,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.SendAndResponseLine("Lf", " okay")
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     ' Only 1 MB engines get the flash type check before programming.
                     If m_EngineSerialPortAccess.m_engineMemorySize = "1 MB" Then
@@ -1003,7 +1003,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 totalTime = totalTime.AddMinutes(loadMinutes)
                 lblLoadTime.Text = loadMinutes.ToString & " MINUTES   ( " & totalTime.ToShortTimeString & " )"
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
                 retryEraseLoopCount = 3
 
                 'Goto next state
@@ -1033,7 +1033,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.EraseAndVerifySector(sectorProgress)
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
 
@@ -1065,7 +1065,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         pbSendData.Maximum = endCharIndex
 
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         'Goto next state
                         m_PresentState = STATE_MACHINE.WRITE_SECTOR_DATA_STATE
                     ElseIf sectorNumberResponse = "Skipped" Then
@@ -1079,7 +1079,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         ' on a range of 0 to 131073 gives 49.99, shown as 50% Complete.
                         lblProgress.Text = Convert.ToString((CType(((charIndex - pbSendDataTotal.Minimum) / (pbSendDataTotal.Maximum - pbSendDataTotal.Minimum)) * 100, Integer))) & "% Complete"
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         'Goto next state
                         m_PresentState = STATE_MACHINE.COMPLETE_ERASE_AND_WRITE_SECTOR_STATE
                     End If
@@ -1117,7 +1117,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 If charIndex >= endCharIndex Then
                     'Goto next state
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.CHECK_WRITE_SECTOR_RESPONSE_STATE
                 End If
                 '--------------------------------------------------------------------------------
@@ -1126,7 +1126,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     Me.Cursor = Cursors.WaitCursor
                     m_EngineSerialPortAccess.CheckWriteSectorResponse()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     'Goto next state
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
@@ -1149,7 +1149,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                             ErrorBox(m_errorMsg, True)
                         Else
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
 
                             If retryEraseLoopCount > 1 Then
                                 tmrStateMachine.Interval = 150
@@ -1185,7 +1185,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 
                     ' The file was successfuly sent sector by sector.  
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.COMPLETE_ERASE_AND_WRITE_SECTOR_STATE
 
@@ -1205,7 +1205,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                             pbSendData.Value = pbSendData.Minimum
                             pbSendDataTotal.Value = CType((pbSendDataTotal.Maximum / 2) - 1, Integer)
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
                             'Goto next state
                             m_PresentState = STATE_MACHINE.ERASE_SECTOR_STATE
                         End If
@@ -1270,12 +1270,12 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     If eePromSectorNumber > 255 Then
                         eePromSectorNumber = 0
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         'Goto next state
                         m_PresentState = STATE_MACHINE.SET_NORMAL_PROGRAMMING_MODE_STATE
                     Else
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                     End If
 
                 Catch ex As Exception
@@ -1300,7 +1300,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.SendAndResponseLine("Lc", " okay")
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     ' = binds tighter than Or, so this reads m_HO_S Or m_3V_O_G Or (m_5V_O =
                     ' True). Any one of the three flags leads to the parameter sector erase.
                     If m_EngineSerialPortAccess.m_HO_S Or m_EngineSerialPortAccess.m_3V_O_G Or m_EngineSerialPortAccess.m_5V_O = True Then
@@ -1339,7 +1339,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         m_EngineSerialPortAccess.EraseAndVerifySector(3)
                     End If
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_WORKING_ADDRESS_2_STATE
 
@@ -1362,7 +1362,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' address as before.
                     m_EngineSerialPortAccess.SendAndResponseLine("y" & m_engineAddress, " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_SCS_MODE_2_STATE
                 Catch ex As Exception
@@ -1382,7 +1382,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.SetSCSMode()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
 
                     m_PresentState = STATE_MACHINE.SEND_STARTUP_STATE
@@ -1404,7 +1404,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("u4", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
 
                     m_PresentState = STATE_MACHINE.SEND_FEATURE_RESET_STATE
@@ -1431,7 +1431,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_EngineSerialPortAccess.SendAndResponseLine("F0", " okay")
                     m_EngineSerialPortAccess.m_comPort.ReadTimeout = 500
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.SET_TIU_SCAN_ENABLE_STATE
 
@@ -1456,7 +1456,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' search.
                     m_EngineSerialPortAccess.SendAndResponseLine("X1", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     'Goto next state
                     m_PresentState = STATE_MACHINE.APPEND_TO_FILE_STATE
 

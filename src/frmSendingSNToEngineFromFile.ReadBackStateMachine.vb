@@ -21,7 +21,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.ReadDataString(7634, 262, readMfgData)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.DISPLAY_MFG_DATA_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -52,7 +52,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.ReadDataString(7900, 36, loaderData)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.DISPLAY_LOADER_DATA_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -79,7 +79,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("v0100", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.HORN_OFF_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -96,7 +96,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("h0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.BELL_OFF_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -113,7 +113,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("b0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SCAN_ENABLE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -130,7 +130,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("X1", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     ' Done: the data is shown, and Exit closes the form.
                     pnlStatus.Visible = False
                     pnlProgramming.Visible = False

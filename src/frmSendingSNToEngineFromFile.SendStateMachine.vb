@@ -159,7 +159,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     m_errorMsg = ""
                     ' Each step starts with 3 attempts. The count is only set back to 3 when a
                     ' step succeeds.
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.CHECK_FOR_ENGINES_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -186,7 +186,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                     Else
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         lblEngineState.Text = "Found"
                         ' The shown address is one less than the internal value when that value is
                         ' above 1. For example, internal 5 shows 4, and 1 shows 1.
@@ -212,7 +212,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' "y5" while the label reads 4.
                     m_EngineSerialPortAccess.SendAndResponseLine("y" & m_engineAddress, " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_SCS_MODE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -229,7 +229,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SetSCSMode()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_THROTTLE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -248,7 +248,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' gets its own 3 attempts.
                     m_EngineSerialPortAccess.SendAndResponseLine("s0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_VOLUME_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -265,7 +265,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("v0000", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_LIGHTS_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -282,7 +282,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("aa0", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_QUALITY_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -302,7 +302,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' again after the message; it does not cancel.
                     If qualityLevel >= 95 Then
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
 
                         m_PresentState = STATE_MACHINE.GET_ENGINE_TYPE_STATE
                     Else
@@ -310,7 +310,7 @@ Partial Public Class frmSendingSNToEngineFromFile
 
 
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
                     End If
                 Catch ex As Exception
@@ -328,7 +328,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.GetEngineType()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
                     m_PresentState = STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
                 Catch ex As Exception
@@ -346,7 +346,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.TIULongAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
                 Catch ex As Exception
@@ -363,7 +363,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.TIUExtendedAddressSupport()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -381,7 +381,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     lblEngineType.Text = m_EngineSerialPortAccess.m_engineType
                     lblEngineMemory.Text = m_EngineSerialPortAccess.m_engineMemorySize
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.PREP_FOR_READ_DATA_STATE
                 Catch ex As Exception
@@ -399,7 +399,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 lblPowerWarning.Visible = True
                 lblLoadTime.Text = "2 MINUTES."
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
                 lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.READ_MFG_DATA_STATE
 
@@ -413,7 +413,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' MergeMfgData runs.
                     m_EngineSerialPortAccess.ReadDataString(7634, 262, readMfgData)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
 
                     m_PresentState = STATE_MACHINE.PREP_FOR_DATA_READ_STATE
@@ -469,7 +469,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     End If
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
                     m_stateRetryCount = m_stateRetryCount - 1
@@ -487,7 +487,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' removes what the merged data is built from.
                     MergeMfgData()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -506,7 +506,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     ' SET_NORMAL_PROGRAMMING_MODE_STATE sends "Lc" after the verify.
                     m_EngineSerialPortAccess.SendAndResponseLine("Lf", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.PREP_FOR_ERASE_AND_WRITE_SECTOR_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -522,7 +522,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 ' Only sector 0 is erased, written and verified.
                 sectorNumber = 0
                 m_errorMsg = ""
-                m_stateRetryCount = 3
+                m_stateRetryCount = RETRY_COUNT
                 ' Gives 3 passes through erase, write and verify for the sector: it fails at 2 and
                 ' at 1 and retries, and reaches ErrorBox at 0.
                 sectorRetryCount = 3
@@ -537,7 +537,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     Me.Cursor = Cursors.WaitCursor
                     m_EngineSerialPortAccess.EraseAndVerifySector(sectorNumber)
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message
@@ -559,7 +559,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     Dim response As String = m_EngineSerialPortAccess.SendWriteSectorCommand(sectorNumber, m_EngineSerialPortAccess.m_byteCharArray, writeOffset, writeEndOffset, True)
                     If response = "Success" Then
                         m_errorMsg = ""
-                        m_stateRetryCount = 3
+                        m_stateRetryCount = RETRY_COUNT
                         m_PresentState = STATE_MACHINE.WRITE_SECTOR_DATA_STATE
                     End If
                 Catch ex As Exception
@@ -591,7 +591,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 ' write.
                 If writeOffset >= writeEndOffset Then
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.CHECK_WRITE_SECTOR_RESPONSE_STATE
                 End If
 
@@ -600,7 +600,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     Me.Cursor = Cursors.WaitCursor
                     m_EngineSerialPortAccess.CheckWriteSectorResponse()
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
                     lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
                     Me.Update()
@@ -617,7 +617,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                             ErrorBox(m_errorMsg, True)
                         Else
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
                             pbSendData.Value = 0
                             ' Moves the total bar back to the end of the read phase. For example,
                             ' a maximum of 8193 gives CInt(4095.5), which rounds to even and gives
@@ -651,7 +651,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     m_EngineSerialPortAccess.VerifyWriteSector(sectorNumber, m_EngineSerialPortAccess.m_byteCharArray)
 
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
 
                     m_PresentState = STATE_MACHINE.COMPLETE_ERASE_AND_WRITE_SECTOR_STATE
                 Catch ex As Exception
@@ -663,7 +663,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                             ErrorBox(m_errorMsg, True)
                         Else
                             m_errorMsg = ""
-                            m_stateRetryCount = 3
+                            m_stateRetryCount = RETRY_COUNT
                             pbSendData.Value = 0
                             pbSendDataTotal.Value = CInt((pbSendDataTotal.Maximum / 2) - 1)
                             ' This retry keeps the 1 ms interval set above, unlike the retry from
@@ -685,7 +685,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 Try
                     m_EngineSerialPortAccess.SendAndResponseLine("Lc", " okay")
                     m_errorMsg = ""
-                    m_stateRetryCount = 3
+                    m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.APPEND_TO_FILE_STATE
                 Catch ex As Exception
                     m_errorMsg = Me.m_errorMsg & vbNewLine & "Retry count of : " & m_stateRetryCount.ToString() & vbNewLine & ex.Message

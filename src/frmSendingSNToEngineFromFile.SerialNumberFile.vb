@@ -24,7 +24,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 m_PresentState = STATE_MACHINE.CANCEL_STATE
             Else
                 Me.m_errorMsg = ""
-                Me.m_stateRetryCount = 3 'Retry this state again
+                Me.m_stateRetryCount = RETRY_COUNT 'Retry this state again
             End If
 
         Else

@@ -106,11 +106,7 @@ Partial Public Class frmSendingSNToEngineFromFile
     ''' check.
     ''' </summary>
     Dim m_errorMsg As String = ""               'String to show comlink failure
-    ''' <summary>
-    ''' Starts at 3 like RETRY_COUNT, but it is a separate literal, so changing RETRY_COUNT does not
-    ''' change this starting value.
-    ''' </summary>
-    Dim m_stateRetryCount As Integer = 3        'Retry count for each state
+    Dim m_stateRetryCount As Integer = RETRY_COUNT        'Retry count for each state
 
     ''' <summary>
     ''' Every new form instance starts the state machine at the port-preparation state.
