@@ -94,8 +94,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     m_PresentState = STATE_MACHINE.SEARCH_FOR_TIU_STATE
                 Catch ex As Exception
                     ' OK goes on to the next port in the list; Cancel closes the form.
-                    If MsgBox("WARNING: Unable to search for TIU on " & portName & vbNewLine & ex.Message & vbNewLine & vbNewLine & "Another running program may be using this port.", MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation Or _
-                                  MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Ok Then
+                    If MsgBox("WARNING: Unable to search for TIU on " & portName & vbNewLine & ex.Message & vbNewLine & vbNewLine & "Another running program may be using this port.", MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation) = MsgBoxResult.Ok Then
                         m_PresentState = STATE_MACHINE.GET_PORTS_STATE
                     Else
                         m_PresentState = STATE_MACHINE.CANCEL_STATE

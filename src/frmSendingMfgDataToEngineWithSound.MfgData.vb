@@ -64,10 +64,8 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
     Private Sub ErrorBox(ByVal errorMessage As String, Optional ByVal retryButton As Boolean = True)
         Media.SystemSounds.Asterisk.Play()
         If retryButton Then
-            ' YesNo (4) + OkCancel (1) = 5 gives Retry/Cancel buttons, and Critical (16) +
-            ' Question (32) = 48 gives the exclamation icon. Only Cancel aborts. Retry clears the
-            ' error and resets the retry count to 3.
-            If MsgBox("An Error has occured during " & CrLf & lblTitle.Text & CrLf & CrLf & "Logged as Error in" & CrLf & m_PresentState.ToString & CrLf & lblStatus.Text & CrLf & errorMessage, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.OkCancel, Nothing) = MsgBoxResult.Cancel Then
+            ' Only Cancel aborts. Retry clears the error and resets the retry count.
+            If MsgBox("An Error has occured during " & CrLf & lblTitle.Text & CrLf & CrLf & "Logged as Error in" & CrLf & m_PresentState.ToString & CrLf & lblStatus.Text & CrLf & errorMessage, MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel, Nothing) = MsgBoxResult.Cancel Then
                 ' The state names appear in the message through ToString, so renaming an enum
                 ' member changes what is reported.
                 m_PresentState = STATE_MACHINE.CANCEL_STATE

@@ -74,7 +74,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_PresentState = STATE_MACHINE.PREP_FOR_GET_PORTS_STATE
 
                 Catch ex As Exception
-                    MsgBox("Sound File Error.   Try again or call for support." & vbNewLine & vbNewLine & dlgOpenSoundFile.FileName & vbNewLine & ex.Message, CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle), "MELMEZA File Error")
+                    MsgBox("Sound File Error.   Try again or call for support." & vbNewLine & vbNewLine & dlgOpenSoundFile.FileName & vbNewLine & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "MELMEZA File Error")
                     m_PresentState = STATE_MACHINE.CANCEL_STATE
                 End Try
                 '--------------------------------------------------------------------------------
@@ -175,7 +175,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' port. Cancel ends the load.
                     If MsgBox("WARNING: Unable to search for TIU on " & theSelectedPort & vbNewLine & ex.Message & vbNewLine & vbNewLine & _
                             "Another running program may be using this port.", _
-                            CType(MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, MsgBoxStyle)) = vbOK Then
+                            MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = vbOK Then
                         m_PresentState = STATE_MACHINE.GET_PORTS_STATE
                     Else
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
@@ -191,7 +191,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 ' it then appears every 51 attempts.
                 If TIU_Status_Message_Count > 50 Then
                     MsgBox("WARNING: The program is having a hard time finding a TIU connected." & vbNewLine & _
-                           "Confirm that all the connections are correct and cycle power on the TIU.", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                           "Confirm that all the connections are correct and cycle power on the TIU.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                     TIU_Status_Message_Count = 0
                 End If
                 ' Every status line goes to the top of the list, so the latest step is always
@@ -283,14 +283,14 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                             "No Engine was found on the track." & vbNewLine & _
                             "Place one engine on the track and retry." & vbNewLine & vbNewLine & _
                             "NOTE: Be sure the engine addess is NOT set to 0.", _
-                            CType(MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                            MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                         'Goto next state
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                     ElseIf engineCount > 1 Then
                         MsgBox("Critical Error.  Unable to continue" & vbNewLine & vbNewLine & _
                             "Multiple Engines (" & engineCount.ToString & ") were found on the track." & vbNewLine & _
                             "Place only one engine on the track and retry.", _
-                            CType(MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                            MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                         'Goto next state
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                     Else
@@ -448,7 +448,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         MsgBox("Critical Error.  Unable to continue" & vbNewLine & vbNewLine & _
                             "Track Interface Quality level is too low. (" & quality.ToString & ")" & vbNewLine & _
                             "Try to improve the Engine on the track and retry.", _
-                            CType(MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                            MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                         m_errorMsg = ""
                         m_stateRetryCount = RETRY_COUNT
                         'Goto next state
@@ -556,7 +556,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                                    "This version of the TIU code does not support long addressing," & vbNewLine & _
                                    "which is required for the selected Sound File size (" & m_MELMEZASoundFileAccess.m_fileMemorySize & ")." & vbNewLine & vbNewLine & _
                                    "Download the latest TIU code version and try again.", _
-                                   CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                                   MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                             m_PresentState = STATE_MACHINE.CANCEL_STATE
                         Else
                             'Goto next state
@@ -568,7 +568,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                                    "This version of the TIU code does not support extended addressing," & vbNewLine & _
                                    "which is required for the selected Sound File size (" & m_MELMEZASoundFileAccess.m_fileMemorySize & ")." & vbNewLine & vbNewLine & _
                                    "Download the latest TIU code version and try again.", _
-                                   CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                                   MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                             m_PresentState = STATE_MACHINE.CANCEL_STATE
                         Else
                             'Goto next state
@@ -578,7 +578,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                         MsgBox("Critical Error. Unable to continue." & vbNewLine & vbNewLine & _
                                "This version of the DCS Loader code does not support the selected Sound File size (" & m_MELMEZASoundFileAccess.m_fileMemorySize & ")." & vbNewLine & vbNewLine & _
                                "Download the latest DCS Loader code version and try again.", _
-                               CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                               MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                         m_PresentState = STATE_MACHINE.CANCEL_STATE
                 End Select
 
@@ -589,7 +589,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                            "This version of the TIU code does not support extended addressing," & vbNewLine &
                            "which is required for HO and PS3 O engines." & vbNewLine & vbNewLine &
                            "Download the latest TIU code version and try again.",
-                           CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                           MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                     m_PresentState = STATE_MACHINE.CANCEL_STATE
                 ElseIf m_PresentState <> STATE_MACHINE.CANCEL_STATE Then
                     m_PresentState = STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
@@ -615,7 +615,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                                "The selected Sound File size (" & m_MELMEZASoundFileAccess.m_fileMemorySize & ") is not compatable " & vbNewLine & _
                                "with the Engine memory size (" & m_EngineSerialPortAccess.m_engineMemorySize & ")." & vbNewLine & vbNewLine & _
                                "Select a different File or Engine and try again.", _
-                               CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                               MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                         pnlStatus.Visible = False
                         pnlInstructions.Visible = True
                         lblFileLoaded.Text = ""
@@ -629,7 +629,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                                    "The selected Sound File type (" & m_MELMEZASoundFileAccess.m_fileEngineType & ") is not" & vbNewLine & _
                                    "compatable with the Engine type (" & m_EngineSerialPortAccess.m_engineType & ")." & vbNewLine & vbNewLine & _
                                    "Select a different File or Engine and try again.", _
-                                   CType(MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MsgBoxStyle))
+                                   MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                             pnlStatus.Visible = False
                             pnlInstructions.Visible = True
                             lblFileLoaded.Text = ""

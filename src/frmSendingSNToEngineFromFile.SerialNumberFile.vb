@@ -20,7 +20,7 @@ Partial Public Class frmSendingSNToEngineFromFile
         If retryButton = True Then
             ' Retry clears the error and sets the retry count to 3 for the current state. Cancel
             ' moves the state machine to CANCEL_STATE.
-            If MsgBox("An Error has occured during " & vbCrLf & Me.lblTitle.Text & vbCrLf & vbCrLf & "Logged as Error in" & vbCrLf & CStr(Me.m_PresentState.ToString()) & vbCrLf & Me.lblStatus.Text & vbCrLf & errorMessage, MsgBoxStyle.Question + MsgBoxStyle.RetryCancel + MsgBoxStyle.Critical) = MsgBoxResult.Cancel Then
+            If MsgBox("An Error has occured during " & vbCrLf & Me.lblTitle.Text & vbCrLf & vbCrLf & "Logged as Error in" & vbCrLf & Me.m_PresentState.ToString() & vbCrLf & Me.lblStatus.Text & vbCrLf & errorMessage, MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel) = MsgBoxResult.Cancel Then
                 m_PresentState = STATE_MACHINE.CANCEL_STATE
             Else
                 Me.m_errorMsg = ""
@@ -30,7 +30,7 @@ Partial Public Class frmSendingSNToEngineFromFile
         Else
 
             ' An OK-only box can only return Ok, so this path always cancels.
-            If MsgBox("An Error has occured during " & vbCrLf & Me.lblTitle.Text & vbCrLf & vbCrLf & "Logged as Error in" & vbCrLf & CStr(Me.m_PresentState.ToString()) & vbCrLf & Me.lblStatus.Text & vbCrLf & errorMessage, MsgBoxStyle.Exclamation) = MsgBoxResult.Ok Then
+            If MsgBox("An Error has occured during " & vbCrLf & Me.lblTitle.Text & vbCrLf & vbCrLf & "Logged as Error in" & vbCrLf & Me.m_PresentState.ToString() & vbCrLf & Me.lblStatus.Text & vbCrLf & errorMessage, MsgBoxStyle.Exclamation) = MsgBoxResult.Ok Then
                 m_PresentState = STATE_MACHINE.CANCEL_STATE
             End If
 
