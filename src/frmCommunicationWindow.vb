@@ -51,7 +51,7 @@ Public Class frmCommunicationWindow
                 Me.SerialPortAccess.BaudRate = 57600
                 ' "N, 8, 1" is only display text. It matches SerialPort's defaults (no parity, 8
                 ' data bits, one stop bit), which are not set here.
-                lblStatus.Text = "Trying to open the Serial Port " & Me.SerialPortAccess.PortName.ToString & " at " & Me.SerialPortAccess.BaudRate.ToString & ", N, 8, 1"
+                lblStatus.Text = "Trying to open the Serial Port " & Me.SerialPortAccess.PortName & " at " & Me.SerialPortAccess.BaudRate.ToString & ", N, 8, 1"
                 Try
                     If SerialPortAccess.IsOpen Then SerialPortAccess.Close()    ' Added to solve problem of com port not being closed when loader fails during initialize process
                     Me.SerialPortAccess.Open()
@@ -64,7 +64,7 @@ Public Class frmCommunicationWindow
                 End Try
 
             Case STATE_MACHINE.SEARCH_FOR_RECEIVE
-                lblStatus.Text = "Connected to Serial Port " & Me.SerialPortAccess.PortName.ToString & " at " & Me.SerialPortAccess.BaudRate.ToString & ", N, 8, 1"
+                lblStatus.Text = "Connected to Serial Port " & Me.SerialPortAccess.PortName & " at " & Me.SerialPortAccess.BaudRate.ToString & ", N, 8, 1"
                 ' Forces a repaint because this handler runs on the UI thread between ticks.
                 Me.Update()
 

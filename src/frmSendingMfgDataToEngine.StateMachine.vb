@@ -104,7 +104,7 @@ Partial Public Class frmSendingMfgDataToEngine
             Case STATE_MACHINE.SEARCH_FOR_TIU_STATE
                 ' PadRight gives a space and then dots, searchCount characters in all and never
                 ' fewer than one. For example, searchCount 4 gives " ..." (a space and 3 dots).
-                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & " ".PadRight(searchCount, "."c)
+                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & " ".PadRight(searchCount, "."c)
                 searchCount = searchCount + 1
                 ' The warning shows after 50 tries. The counter then starts over and the search
                 ' goes on; it does not stop.
@@ -129,7 +129,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.GET_PASSWORD_STATE
-                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -143,10 +143,10 @@ Partial Public Class frmSendingMfgDataToEngine
             Case STATE_MACHINE.SCAN_DISABLE_STATE
                 pnlInstructions.Visible = False
                 pnlStatus.Visible = True
-                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName
                 ' From now on OPEN_PORT_STATE uses this port and does not scan.
-                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName.ToString()
-                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName
+                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -166,7 +166,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     End If
                 End Try
             Case STATE_MACHINE.CHECK_FOR_ENGINES_STATE
-                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -199,7 +199,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_WORKING_ADDRESS_STATE
-                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -218,7 +218,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_SCS_MODE_STATE
-                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -235,7 +235,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_THROTTLE_STATE
-                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -254,7 +254,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_VOLUME_STATE
-                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -271,7 +271,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_LIGHTS_STATE
-                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -288,7 +288,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_QUALITY_STATE
-                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -317,7 +317,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.GET_ENGINE_TYPE_STATE
-                lblStatus.Text = "Getting engine type of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Getting engine type of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -335,7 +335,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
-                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -352,7 +352,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     End If
                 End Try
             Case STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
-                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -368,7 +368,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     End If
                 End Try
             Case STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
-                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -395,7 +395,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 lblLoadTime.Text = "2 MINUTES."
                 m_errorMsg = ""
                 m_stateRetryCount = RETRY_COUNT
-                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.PREP_FOR_DATA_READ_STATE
 
             Case STATE_MACHINE.PREP_FOR_DATA_READ_STATE
@@ -419,7 +419,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 pbSendData.Maximum = readEndAddress + 1
                 pbSendData.Value = 0
 
-                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.READ_DATA_STATE
 
             Case STATE_MACHINE.READ_DATA_STATE
@@ -470,7 +470,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
-                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -490,7 +490,7 @@ Partial Public Class frmSendingMfgDataToEngine
 
             Case STATE_MACHINE.PREP_FOR_ERASE_AND_WRITE_SECTOR_STATE
                 tmrStateMachine.Interval = 1
-                lblStatus.Text = "Sending the SN Data to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Sending the SN Data to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 ' Only sector 0 is erased, written and verified.
                 sectorNumber = 0
                 m_errorMsg = ""
@@ -502,7 +502,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 m_PresentState = STATE_MACHINE.ERASE_SECTOR_STATE
 
             Case STATE_MACHINE.ERASE_SECTOR_STATE
-                lblStatus.Text = "Erasing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Erasing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -520,7 +520,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
-                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -543,7 +543,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.WRITE_SECTOR_DATA_STATE
-                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
                 Try
                     ' One block goes out per tick with no reply expected. A failed write goes
                     ' straight to ErrorBox with no retry, and the device's reply is only checked
@@ -574,7 +574,7 @@ Partial Public Class frmSendingMfgDataToEngine
                     m_errorMsg = ""
                     m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
-                    lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                    lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                     Me.Update()
                 Catch ex As Exception
                     ' After 3 failed reply checks the whole sector is done again from the erase,
@@ -615,7 +615,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 ' later pass started from here, runs at 1 ms again.
                 tmrStateMachine.Interval = 1
                 lblRetryRate.Text = ""
-                lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -651,7 +651,7 @@ Partial Public Class frmSendingMfgDataToEngine
             Case STATE_MACHINE.SET_NORMAL_PROGRAMMING_MODE_STATE
                 ' The steps after programming run at 250 ms per tick.
                 tmrStateMachine.Interval = 250
-                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -668,7 +668,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_VOLUME_HIGH_STATE
-                lblStatus.Text = "Setting volume high using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting volume high using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -685,7 +685,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_HORN_OFF_STATE
-                lblStatus.Text = "Setting horn off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting horn off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -702,7 +702,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_BELL_OFF_STATE
-                lblStatus.Text = "Setting bell off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting bell off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -719,7 +719,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_TIU_SCAN_ENABLE_STATE
-                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -755,7 +755,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SET_SCS_MODE_3RD_TIME_STATE
-                lblStatus.Text = "Setting SCS mode using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting SCS mode using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -772,7 +772,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SEND_STARTUP_STATE
-                lblStatus.Text = "Sending start-up using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Sending start-up using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -789,7 +789,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.SEND_FEATURE_RESET_STATE
-                lblStatus.Text = "Sending Feature Reset using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Sending Feature Reset using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -806,7 +806,7 @@ Partial Public Class frmSendingMfgDataToEngine
                 End Try
 
             Case STATE_MACHINE.COMPLETE_STATE
-                lblStatus.Text = "Completed Sending Serial Number Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Completed Sending Serial Number Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 MsgBox("Sending the Serial Number Data to the Engine is Complete!" & vbNewLine & vbNewLine & "Serial Number : " & lblSerialNumber.Text, MsgBoxStyle.Information)

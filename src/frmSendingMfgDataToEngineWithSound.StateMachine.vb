@@ -63,7 +63,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     If dlgOpenSoundFile.FileName.Length < 47 Then
                         lblFileLoaded.Text = dlgOpenSoundFile.FileName
                     Else
-                        lblFileLoaded.Text = "..." & Microsoft.VisualBasic.Right(dlgOpenSoundFile.FileName.ToString, 47)
+                        lblFileLoaded.Text = "..." & Microsoft.VisualBasic.Right(dlgOpenSoundFile.FileName, 47)
                     End If
                     lblFileType.Text = m_MELMEZASoundFileAccess.m_fileEngineType
                     lblFileMemory.Text = m_MELMEZASoundFileAccess.m_fileMemorySize
@@ -185,7 +185,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SEARCH_FOR_TIU_STATE
                 'Update status box
-                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString & " ".PadRight(TIU_Status_Message_Count, "."c)
+                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & " ".PadRight(TIU_Status_Message_Count, "."c)
                 TIU_Status_Message_Count += 1
                 ' The warning first appears on the 51st attempt. Because the count restarts at 0,
                 ' it then appears every 51 attempts.
@@ -222,7 +222,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.GET_PASSWORD_STATE  'SECURITY_OPTIONAL_CODE
                 'Update status box
-                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -238,12 +238,12 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 'Update status box
                 pnlInstructions.Visible = False
                 pnlStatus.Visible = True
-                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName
                 ' Storing the found port replaces "Auto". From here on, including a restart after
                 ' a low quality reading, the port search opens this port directly instead of
                 ' stepping through the list.
-                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName.ToString
-                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName
+                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -269,7 +269,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
             Case STATE_MACHINE.CHECK_FOR_ENGINES_STATE
                 Dim engineCount As Integer
                 'Update status box
-                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -317,7 +317,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_WORKING_ADDRESS_STATE
                 'Update status box
-                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -338,7 +338,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_SCS_MODE_STATE
                 'Update status box
-                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -360,7 +360,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_THROTTLE_STATE
                 'Update status box
-                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -383,7 +383,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_VOLUME_STATE
                 'Update status box
-                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -406,7 +406,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_LIGHTS_STATE
                 'Update status box
-                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -429,7 +429,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_QUALITY_STATE
                 'Update status box
-                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -465,7 +465,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
                 'Update status box
-                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -485,7 +485,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
                 'Update status box
-                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -505,7 +505,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.GET_ENGINE_TYPE_STATE
                 'Update status box
-                lblStatus.Text = "Getting Engine type using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Getting Engine type using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -597,7 +597,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 
             Case STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
                 'Update status box
-                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -652,7 +652,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.TRANSFER_MFG_DATA_STATE
                 'Update status box
-                lblStatus.Text = "Transfer SN Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Transfer SN Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -682,7 +682,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.DEALER_INSERT_LOADER_INFO_STATE
                 'Update status box
-                lblStatus.Text = "Sending Loader Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Sending Loader Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -704,7 +704,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.TRANSFER_ODOMETER_DATA_STATE
                 'Update status box
-                lblStatus.Text = "Transfer Odometer Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Transfer Odometer Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -725,7 +725,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.TRANSFER_CHRONOMETER_DATA_STATE
                 'Update status box
-                lblStatus.Text = "Transfer Chrono Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Transfer Chrono Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -769,7 +769,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.CALCULATE_CHECKSUM_STATE
                 'Update status box
-                lblStatus.Text = "Calculate Checksum Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Calculate Checksum Data from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -813,7 +813,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 'STEAM engines only.
 
                 'Update status box
-                lblStatus.Text = "Reading the Boiler EIS fields from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Reading the Boiler EIS fields from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -843,7 +843,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
 
             Case STATE_MACHINE.READ_EIS_FIELD_STATE
                 'Update status box
-                lblStatus.Text = "Reading Flash EIS fields from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Reading Flash EIS fields from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -869,7 +869,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
                 'Update status box
-                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -903,7 +903,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.GET_1M_FLASH_TYPE_STATE
                 'Update status box
-                lblStatus.Text = "Checking 1 MB Flash Type using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Checking 1 MB Flash Type using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -926,14 +926,14 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 ' state sets 250 ms for the closing steps.
                 tmrStateMachine.Interval = 1
                 ' Set message on status bar
-                lblStatus.Text = "Sending the Sound File to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Sending the Sound File to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
 
                 ' Same shortening as the file label, with a 65 character limit, so this label
                 ' never exceeds 68 characters.
                 If dlgOpenSoundFile.FileName.Length < 65 Then
                     lblFileName.Text = dlgOpenSoundFile.FileName
                 Else
-                    lblFileName.Text = "..." & Microsoft.VisualBasic.Right(dlgOpenSoundFile.FileName.ToString, 65)
+                    lblFileName.Text = "..." & Microsoft.VisualBasic.Right(dlgOpenSoundFile.FileName, 65)
                 End If
 
                 pnlInstructions.Visible = False
@@ -996,7 +996,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 sectorProgress = 0
                 pbSendDataTotal.Minimum = 0
                 g_StartSendTime = TimeOfDay
-                lblStartTime.Text = "Started at: " & TimeOfDay.ToShortTimeString.ToString
+                lblStartTime.Text = "Started at: " & TimeOfDay.ToShortTimeString
                 'Calculate the total sending time & display.
                 Dim loadMinutes As Integer = CType((My.Settings.Average1KBSendTimeInSec * (m_MELMEZASoundFileAccess.m_fileContentsLength / 1000)), Integer)
                 Dim totalTime As Date = TimeOfDay
@@ -1019,7 +1019,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     If sectorProgress = 2 Or sectorProgress = 3 Then sectorProgress = 4
                 End If
 
-                lblStatus.Text = "Erasing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Erasing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
 
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
@@ -1047,7 +1047,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
                 'Set message on status bar
-                lblStatus.Text = "Writing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString & "    (" & Hex(charIndex / 2).Trim.PadLeft(6, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "    (" & Hex(charIndex / 2).Trim.PadLeft(6, "0"c) & ")"
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -1095,7 +1095,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
             Case STATE_MACHINE.WRITE_SECTOR_DATA_STATE
 
                 'Set message on status bar
-                lblStatus.Text = "Writing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString & "    (" & Hex(charIndex / 2).Trim.PadLeft(6, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "    (" & Hex(charIndex / 2).Trim.PadLeft(6, "0"c) & ")"
 
                 Try
                     ' One BLOCK_SIZE slice of the character buffer goes out per tick with the
@@ -1132,7 +1132,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
 
                     ' Set message on status bar
-                    lblStatus.Text = "Verifing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                    lblStatus.Text = "Verifing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                     Me.Update()
 
                 Catch ex As Exception
@@ -1173,7 +1173,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 tmrStateMachine.Interval = 1
                 lblRetryRate.Text = ""
                 'Set message on status bar
-                lblStatus.Text = "Verifing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Verifing Sector " & sectorProgress.ToString & " of " & TotalSectorCount.ToString & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -1245,7 +1245,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 tmrStateMachine.Interval = 1
 
                 'Set message on status bar
-                lblStatus.Text = "Sending HO Engine EE data using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString & "   (" & Hex(eePromSectorNumber).Trim.PadLeft(2, "0"c) & ")"
+                lblStatus.Text = "Sending HO Engine EE data using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(eePromSectorNumber).Trim.PadLeft(2, "0"c) & ")"
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1290,7 +1290,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 ' 250 ms for the closing exchanges after programming.
                 tmrStateMachine.Interval = 250
                 'Update status box
-                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -1321,7 +1321,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.ERASE_PARAMETER_SECTORS_STATE
                 'Update status box
-                lblStatus.Text = "Erase Parameter Sectors from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Erase Parameter Sectors from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -1353,7 +1353,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_WORKING_ADDRESS_2_STATE
                 'Update status box
-                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1375,7 +1375,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_SCS_MODE_2_STATE
                 'Update status box
-                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1397,7 +1397,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SEND_STARTUP_STATE
                 'Update status box
-                lblStatus.Text = "Sending shutdown using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Sending shutdown using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1419,7 +1419,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SEND_FEATURE_RESET_STATE
                 'Update status box
-                lblStatus.Text = "Sending Feature Reset using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Sending Feature Reset using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1447,7 +1447,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.SET_TIU_SCAN_ENABLE_STATE
                 'Update status box
-                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
@@ -1489,7 +1489,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 '--------------------------------------------------------------------------------
             Case STATE_MACHINE.COMPLETE_STATE
                 'Update status box
-                lblStatus.Text = "Completed Sending Sound file to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString
+                lblStatus.Text = "Completed Sending Sound file to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
 
                 Me.Update()
@@ -1513,7 +1513,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                     ' Load time seems dependent on throttle and in motion... hard to calculate. Keep running average.
                     My.Settings.Average1KBSendTimeInSec = (My.Settings.Average1KBSendTimeInSec + temp) / 2
                 End If
-                MsgBox("Sending the Serial Number Data and the" & vbNewLine & "Sound File to the Engine is Complete!" & vbNewLine & vbNewLine & "Completed at: " & TimeOfDay.ToShortTimeString.ToString & vbNewLine & "Total time was " & totalMinutes.ToString & " minutes.", Microsoft.VisualBasic.MsgBoxStyle.Information)
+                MsgBox("Sending the Serial Number Data and the" & vbNewLine & "Sound File to the Engine is Complete!" & vbNewLine & vbNewLine & "Completed at: " & TimeOfDay.ToShortTimeString & vbNewLine & "Total time was " & totalMinutes.ToString & " minutes.", Microsoft.VisualBasic.MsgBoxStyle.Information)
 
                 ' CANCEL_STATE is set before closing, so any tick that still arrives only closes.
                 ' Exit Sub leaves the timer off.

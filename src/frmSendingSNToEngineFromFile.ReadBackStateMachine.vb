@@ -15,7 +15,7 @@ Partial Public Class frmSendingSNToEngineFromFile
 
         Select Case m_PresentState
             Case STATE_MACHINE.READ_MFG_DATA_STATE
-                lblStatus.Text = "Getting the SN Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Getting the SN Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -46,7 +46,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 m_PresentState = STATE_MACHINE.READ_LOADER_DATA_STATE
 
             Case STATE_MACHINE.READ_LOADER_DATA_STATE
-                lblStatus.Text = "Getting the Loader Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Getting the Loader Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -73,7 +73,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 m_PresentState = STATE_MACHINE.RESTORE_VOLUME_STATE
 
             Case STATE_MACHINE.RESTORE_VOLUME_STATE
-                lblStatus.Text = "Setting volume high using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting volume high using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -90,7 +90,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.HORN_OFF_STATE
-                lblStatus.Text = "Setting horn off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting horn off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -107,7 +107,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.BELL_OFF_STATE
-                lblStatus.Text = "Setting bell off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting bell off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -124,7 +124,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SCAN_ENABLE_STATE
-                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting TIU scan enable using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try

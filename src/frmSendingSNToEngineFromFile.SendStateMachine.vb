@@ -108,7 +108,7 @@ Partial Public Class frmSendingSNToEngineFromFile
             Case STATE_MACHINE.SEARCH_FOR_TIU_STATE
                 ' PadRight gives a space and then dots, searchCount characters in all and never
                 ' fewer than one. For example, searchCount 4 gives " ..." (a space and 3 dots).
-                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & " ".PadRight(searchCount, "."c)
+                lblStatus.Text = "Searching for TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & " ".PadRight(searchCount, "."c)
                 searchCount = searchCount + 1
                 ' The warning shows after 50 tries. The counter then starts over and the search
                 ' goes on; it does not stop.
@@ -133,7 +133,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.GET_PASSWORD_STATE
-                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Unlocking the TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -147,10 +147,10 @@ Partial Public Class frmSendingSNToEngineFromFile
             Case STATE_MACHINE.SCAN_DISABLE_STATE
                 pnlInstructions.Visible = False
                 pnlStatus.Visible = True
-                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblTIUFound.Text = "TIU FOUND ON " & m_EngineSerialPortAccess.m_comPort.PortName
                 ' From now on OPEN_PORT_STATE uses this port and does not scan.
-                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName.ToString()
-                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                My.Settings.ComPort = m_EngineSerialPortAccess.m_comPort.PortName
+                lblStatus.Text = "Disabling Scan using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -170,7 +170,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     End If
                 End Try
             Case STATE_MACHINE.CHECK_FOR_ENGINES_STATE
-                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Checking for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -203,7 +203,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_WORKING_ADDRESS_STATE
-                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting working engine address " & m_engineAddressDisplay & " using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -222,7 +222,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_SCS_MODE_STATE
-                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting SCS mode of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -239,7 +239,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_THROTTLE_STATE
-                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting throttle off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -258,7 +258,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_VOLUME_STATE
-                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting volume off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -275,7 +275,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_LIGHTS_STATE
-                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Setting lights off using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -292,7 +292,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_QUALITY_STATE
-                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Checking quality of connection using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -321,7 +321,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.GET_ENGINE_TYPE_STATE
-                lblStatus.Text = "Getting engine type of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Getting engine type of TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -339,7 +339,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.LONG_ADDRESS_SUPPORT_STATE
-                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine long address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -356,7 +356,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     End If
                 End Try
             Case STATE_MACHINE.EXTENDED_ADDRESS_SUPPORT_STATE
-                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine extended address support with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -372,7 +372,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     End If
                 End Try
             Case STATE_MACHINE.ENGINE_MEMORY_SIZE_STATE
-                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Determine Engine memory size with TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -399,11 +399,11 @@ Partial Public Class frmSendingSNToEngineFromFile
                 lblLoadTime.Text = "2 MINUTES."
                 m_errorMsg = ""
                 m_stateRetryCount = RETRY_COUNT
-                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.READ_MFG_DATA_STATE
 
             Case STATE_MACHINE.READ_MFG_DATA_STATE
-                lblStatus.Text = "Getting the SN Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Getting the SN Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -446,7 +446,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 pbSendData.Maximum = readEndAddress + 1
                 pbSendData.Value = 0
 
-                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Getting the Existing Sector Data from the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(readAddress).Trim().PadLeft(4, "0"c) & ")"
                 m_PresentState = STATE_MACHINE.READ_DATA_STATE
 
             Case STATE_MACHINE.READ_DATA_STATE
@@ -497,7 +497,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.SET_FAST_PROGRAMMING_MODE_STATE
-                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Change to fast programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -517,7 +517,7 @@ Partial Public Class frmSendingSNToEngineFromFile
 
             Case STATE_MACHINE.PREP_FOR_ERASE_AND_WRITE_SECTOR_STATE
                 tmrSendDataStateMachine.Interval = 1
-                lblStatus.Text = "Sending the SN Data to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Sending the SN Data to the Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 ' Only sector 0 is erased, written and verified.
                 sectorNumber = 0
                 m_errorMsg = ""
@@ -529,7 +529,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 m_PresentState = STATE_MACHINE.ERASE_SECTOR_STATE
 
             Case STATE_MACHINE.ERASE_SECTOR_STATE
-                lblStatus.Text = "Erasing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Erasing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -547,7 +547,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.BEGIN_WRITE_SECTOR_STATE
-                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -570,7 +570,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 End Try
 
             Case STATE_MACHINE.WRITE_SECTOR_DATA_STATE
-                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString() & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
+                lblStatus.Text = "Writing Sector " & sectorNumber.ToString() & " to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(writeOffset / 2).Trim().PadLeft(4, "0"c) & ")"
                 Try
                     ' One block goes out per tick with no reply expected. A failed write goes
                     ' straight to ErrorBox with no retry, and the device's reply is only checked
@@ -601,7 +601,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     m_errorMsg = ""
                     m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.VERIFY_SECTOR_STATE
-                    lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                    lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                     Me.Update()
                 Catch ex As Exception
                     ' After 3 failed reply checks the whole sector is done again from the erase,
@@ -642,7 +642,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 ' later pass started from here, runs at 1 ms again.
                 tmrSendDataStateMachine.Interval = 1
                 lblRetryRate.Text = ""
-                lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Verifing Sector " & sectorNumber.ToString() & " from Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -678,7 +678,7 @@ Partial Public Class frmSendingSNToEngineFromFile
             Case STATE_MACHINE.SET_NORMAL_PROGRAMMING_MODE_STATE
                 ' The steps after programming run at 250 ms per tick.
                 tmrSendDataStateMachine.Interval = 250
-                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Change to normal programming mode for Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
@@ -715,7 +715,7 @@ Partial Public Class frmSendingSNToEngineFromFile
 
             Case STATE_MACHINE.COMPLETE_STATE
                 lblNote.Text = "NOTE: This information reflects the last serial number programmed."
-                lblStatus.Text = "Completed Sending Serial Number Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName.ToString()
+                lblStatus.Text = "Completed Sending Serial Number Data to Engine using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
