@@ -148,8 +148,6 @@ Partial Public Class frmSendingMfgDataToEngine
         Dim bytPackCharacters As Byte
         Dim bytTempSerialNoByte As Byte
 
-        Dim aTemp() As Byte 'Temp array used in packing the new data to overwrite existing data
-        Dim strTempError As String
         Dim byteLoop As Integer
         Dim index As Integer 'Index to the destination array
 
@@ -185,18 +183,14 @@ Partial Public Class frmSendingMfgDataToEngine
             'Now convert each Character to Hex text by splitting it into its Msb and Lsb nibbles
             'The new Mfg data should overwrite the existing data.
             'Take each new character and write its two hex digits into the engine memory image
-            ReDim aTemp(20000)
-            strTempError = Nothing
-            bytTempSerialNoByte = 0
             ' Each character becomes two ASCII hex digits, so the full 262-character record fills
             ' 524 bytes starting at 15268 (through 15791). Any field longer than its width
             ' lengthens the record and shifts every later field, because PadLeft never truncates.
             index = 15268
-            byteLoop = 0
             For byteLoop = 0 To strNewMFGData.Length - 1
                 'The following line gets the current character and converts it to a byte, then
                 'extracts the Msb nibble and the Lsb nibble
-                bytPackCharacters = Convert.ToByte(Val("&H" & Hex(AscW(strNewMFGData.Chars(byteLoop))).Trim))
+                bytPackCharacters = Convert.ToByte(AscW(strNewMFGData.Chars(byteLoop)))
                 'Msb
                 bytTempSerialNoByte = bytPackCharacters And &HF0
                 bytTempSerialNoByte >>= &H4

@@ -45,15 +45,12 @@ Partial Public Class frmSendingSNToEngineFromFile
     Private Sub MergeMfgData()
         'Build up the data buffer with all the data variables to send to engine.
         Dim oneByte As Byte
-        Dim FPFirmwareDateArray As Byte() 'Add a hard coded 0x00 null terminator
-        Dim FPPCBRevDataS As String 'Stand for Mfg data S (for string)
         Dim hexCodeLower4Bits, hexCodeHigher4Bits As Byte              'Byte Array access
-        Dim GrabValue As Byte
         Dim ArrayIndex As Integer
         Dim m As Integer
 
         Dim engineManfDate As String
-        Dim t_FullMansSerialNumber, t_NewCabRoadName, temptempPPB As String
+        Dim productNumber, strNewMFGData, strSerialNumTemp As String
         Dim pcbRevdata As String
         Try
 
@@ -66,81 +63,77 @@ Partial Public Class frmSendingSNToEngineFromFile
 
 
             ' Positions 21 to 27 of the zero-padded serial, the block just before the counter.
-            t_FullMansSerialNumber = Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 21, 7)
+            productNumber = Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 21, 7)
 
             'Put new Cab number
             'This string constructs a data buffer of 96 characters
             'Cab Number , Road Name, Engine Name
-            t_NewCabRoadName = Me.txtEngineCabNumber.Text.PadLeft(32, " "c)
+            strNewMFGData = Me.txtEngineCabNumber.Text.PadLeft(32, " "c)
             ' Each field is right-aligned in 32 characters. PadLeft does not cut longer text, so a
             ' value over 32 characters shifts every field after it.
-            t_NewCabRoadName = t_NewCabRoadName & Me.txtEngineRoadName.Text.PadLeft(32, " "c)
-            t_NewCabRoadName = t_NewCabRoadName & Me.txtEngineName.Text.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & Me.txtEngineRoadName.Text.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & Me.txtEngineName.Text.PadLeft(32, " "c)
 
             ' The new 32-character serial keeps positions 1 to 14 and 21 to 27 of the old one,
             ' puts today's YYMMDD in 15 to 20 and increments the counter.
-            temptempPPB = Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 1, 8)
+            strSerialNumTemp = Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 1, 8)
 
-            temptempPPB = temptempPPB & Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 9, 6)
+            strSerialNumTemp = strSerialNumTemp & Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 9, 6)
 
-            temptempPPB = temptempPPB & Mid$(Now.Year.ToString, 3, 2).Trim.PadLeft(2, "0"c)
-            temptempPPB = temptempPPB & Now.Month.ToString.Trim.PadLeft(2, "0"c)
-            temptempPPB = temptempPPB & Now.Day.ToString.Trim.PadLeft(2, "0"c)
+            strSerialNumTemp = strSerialNumTemp & Mid$(Now.Year.ToString, 3, 2).Trim.PadLeft(2, "0"c)
+            strSerialNumTemp = strSerialNumTemp & Now.Month.ToString.Trim.PadLeft(2, "0"c)
+            strSerialNumTemp = strSerialNumTemp & Now.Day.ToString.Trim.PadLeft(2, "0"c)
 
-            temptempPPB = temptempPPB & Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 21, 7)
+            strSerialNumTemp = strSerialNumTemp & Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 21, 7)
             ' Bumps the five-digit counter in positions 28 to 32. Str adds a leading sign space,
             ' hence the Trim, so "00041" becomes "00042". At 99999 the result has six digits, and
             ' since PadLeft never truncates, the serial grows to 33 characters and every later
             ' field shifts by one.
-            temptempPPB = temptempPPB & Str(Val(Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 28, 5)) + 1).Trim.PadLeft(5, "0"c)
+            strSerialNumTemp = strSerialNumTemp & Str(Val(Mid$(Me.txtFullSerialNumber.Text.Trim.PadLeft(32, "0"c), 28, 5)) + 1).Trim.PadLeft(5, "0"c)
 
-            t_NewCabRoadName = t_NewCabRoadName & temptempPPB.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & strSerialNumTemp.PadLeft(32, " "c)
 
 
             'Now put in the new manufacture date reformatted to 'RYMD' format 
-            t_NewCabRoadName = t_NewCabRoadName & Mid$(Now.Year.ToString, 3, 2).PadLeft(2, "0"c)
-            t_NewCabRoadName = t_NewCabRoadName & Now.Month.ToString.PadLeft(2, "0"c)
-            t_NewCabRoadName = t_NewCabRoadName & Now.Day.ToString.PadLeft(2, "0"c)
+            strNewMFGData = strNewMFGData & Mid$(Now.Year.ToString, 3, 2).PadLeft(2, "0"c)
+            strNewMFGData = strNewMFGData & Now.Month.ToString.PadLeft(2, "0"c)
+            strNewMFGData = strNewMFGData & Now.Day.ToString.PadLeft(2, "0"c)
 
-            t_NewCabRoadName = t_NewCabRoadName & Me.txtDSPFilename.Text.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & Me.txtDSPFilename.Text.PadLeft(32, " "c)
 
-            t_NewCabRoadName = t_NewCabRoadName & Me.txtPCBRevData.Text.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & Me.txtPCBRevData.Text.PadLeft(32, " "c)
 
-            t_NewCabRoadName = t_NewCabRoadName & Me.txtSoundFilename.Text.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & Me.txtSoundFilename.Text.PadLeft(32, " "c)
 
-            temptempPPB = t_FullMansSerialNumber.PadLeft(7, "0"c)
+            strSerialNumTemp = productNumber.PadLeft(7, "0"c)
 
             ' This PCB revision comes from the engine's current data (readMfgData positions 238 to
             ' 247), not from txtPCBRevData, which fills the earlier field.
-            temptempPPB = temptempPPB & pcbRevdata.PadLeft(10, "0"c) 'pcb rev
+            strSerialNumTemp = strSerialNumTemp & pcbRevdata.PadLeft(10, "0"c) 'pcb rev
 
 
             ' Padding to 32 first keeps Substring from throwing on a name shorter than 15
             ' characters; longer names are cut to 15.
-            temptempPPB = temptempPPB & Me.txtCustomerName.Text.Trim.PadRight(32, " "c).Substring(0, 15) 'Put the customer name out to the max of 15 characters
+            strSerialNumTemp = strSerialNumTemp & Me.txtCustomerName.Text.Trim.PadRight(32, " "c).Substring(0, 15) 'Put the customer name out to the max of 15 characters
 
             ' The record holds three 32-character names, the 32-character serial, a 6-character
             ' date, three 32-character file and revision fields, and this 32-character block (7
             ' serial + 10 PCB revision + 15 customer): 262 characters in all.
-            t_NewCabRoadName = t_NewCabRoadName & temptempPPB.PadLeft(32, " "c)
+            strNewMFGData = strNewMFGData & strSerialNumTemp.PadLeft(32, " "c)
 
 
             'Encode the serial number data to the data buffer.
             '==========================================================================================
 
-            FPFirmwareDateArray = New Byte(20000) {}
-            FPPCBRevDataS = Nothing
-            GrabValue = 0
             ' The 262-character record becomes 524 hex characters, filling m_byteCharArray from
             ' index 15268 through 15791.
             ArrayIndex = 15268
 
-            For m = 0 To t_NewCabRoadName.Length - 1
+            For m = 0 To strNewMFGData.Length - 1
 
-                ' Each character must have a code from 0 to 255. A higher code gives more than two
-                ' hex digits, so Convert.ToByte throws and the whole merge fails as System Error
-                ' #1.
-                oneByte = Convert.ToByte(Val("&H" & Hex(AscW(t_NewCabRoadName.Chars(m))).Trim & "&"))
+                ' Each character must have a code from 0 to 255. For a higher code Convert.ToByte
+                ' throws and the whole merge fails as System Error #1.
+                oneByte = Convert.ToByte(AscW(strNewMFGData.Chars(m)))
 
                 hexCodeHigher4Bits = (oneByte And 240) >> 4
                 ' Each byte is stored as two upper-case ASCII hex digits, high nibble first.
