@@ -170,7 +170,7 @@ Public Class class_TIURemoteEEDataSerialPort
                         m_dataString = m_dataString & Chr(reply(i))
                     Next i
 
-                    m_dataString = m_dataString & Chr(13)
+                    m_dataString = m_dataString & vbCr
 
                     receivedChecksum = reply(36)
 

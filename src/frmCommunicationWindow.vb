@@ -140,7 +140,7 @@ Public Class frmCommunicationWindow
 
             ' Either line-end key sends the pair CR LF.
             If e.KeyChar = vbCr Or e.KeyChar = vbLf Then
-                SerialPortAccess.Write(Chr(13) & Chr(10))
+                SerialPortAccess.Write(vbCrLf)
             Else
                 SerialPortAccess.Write(e.KeyChar.ToString)
             End If
@@ -169,8 +169,8 @@ Public Class frmCommunicationWindow
 
                 ' WriteLine appends SerialPort.NewLine (LF by default), so the bytes sent are "H2"
                 ' CR LF, which matches the txtSend echo.
-                SerialPortAccess.WriteLine("H2" + Chr(13))
-                txtSend.Text &= "H2" & Chr(13) & Chr(10)
+                SerialPortAccess.WriteLine("H2" + vbCr)
+                txtSend.Text &= "H2" & vbCrLf
 
 
                 ' ReadLine blocks the UI thread until a NewLine arrives or ReadTimeout (500 ms)
@@ -193,8 +193,8 @@ Public Class frmCommunicationWindow
                     SerialPortAccess.ReadExisting()
 
 
-                    SerialPortAccess.WriteLine("H3" + password + Chr(13))
-                    txtSend.Text &= "H3" & password & Chr(13) & Chr(10)
+                    SerialPortAccess.WriteLine("H3" + password + vbCr)
+                    txtSend.Text &= "H3" & password & vbCrLf
 
                     instring = SerialPortAccess.ReadLine().Trim()
                     txtReceive.Text &= instring

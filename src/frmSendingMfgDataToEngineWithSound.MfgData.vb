@@ -152,13 +152,13 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
         Dim index As Integer 'Index to the destination array
 
         Try
-            strNewMFGData = txtEngineCabNumber.Text.PadLeft(32, Chr(&H20))
-            strNewMFGData &= txtEngineRoadName.Text.PadLeft(32, Chr(&H20))
-            strNewMFGData &= txtEngineName.Text.PadLeft(32, Chr(&H20))
+            strNewMFGData = txtEngineCabNumber.Text.PadLeft(32, " "c)
+            strNewMFGData &= txtEngineRoadName.Text.PadLeft(32, " "c)
+            strNewMFGData &= txtEngineName.Text.PadLeft(32, " "c)
             ' The serial block is the dealer number in 6 characters, yymmdd, the 7-digit product
             ' number, then LastSerialNumber + 1. With LastSerialNumber "41", the serial ends in
             ' "42".
-            strSerialNumTemp = My.Settings.DealerNumber.PadLeft(6, Chr(&H20))
+            strSerialNumTemp = My.Settings.DealerNumber.PadLeft(6, " "c)
             strSerialNumTemp &= Mid(Now.Year.ToString, 3, 2).PadLeft(2, "0")
             strSerialNumTemp &= Now.Month.ToString.PadLeft(2, "0")
             strSerialNumTemp &= Now.Day.ToString.PadLeft(2, "0")
@@ -166,19 +166,19 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
             ' LastSerialNumber is only advanced in WriteMfgData. The merge must run before that
             ' increment so the engine and the log line carry the same number.
             strSerialNumTemp &= Str(Val(My.Settings.LastSerialNumber.Trim) + 1).Trim
-            strNewMFGData &= strSerialNumTemp.PadLeft(32, Chr(&H20))
+            strNewMFGData &= strSerialNumTemp.PadLeft(32, " "c)
             strNewMFGData &= Mid(Now.Year.ToString, 3, 2).PadLeft(2, "0")
             strNewMFGData &= Now.Month.ToString.PadLeft(2, "0")
             strNewMFGData &= Now.Day.ToString.PadLeft(2, "0")
-            strNewMFGData &= txtDSPFilename.Text.PadLeft(32, Chr(&H20))
-            strNewMFGData &= txtPCBRevData.Text.PadLeft(32, Chr(&H20))
-            strNewMFGData &= txtSoundFilename.Text.PadLeft(32, Chr(&H20))
+            strNewMFGData &= txtDSPFilename.Text.PadLeft(32, " "c)
+            strNewMFGData &= txtPCBRevData.Text.PadLeft(32, " "c)
+            strNewMFGData &= txtSoundFilename.Text.PadLeft(32, " "c)
             strSerialNumTemp = txtMELMEZAProductNumber.Text.PadLeft(7, "0")
             strSerialNumTemp &= txtPhoneNumber.Text.PadLeft(10, "0")
             ' The customer block is 7 + 10 + 15 = 32 characters. PadRight(32) first keeps
             ' Substring(0, 15) from throwing on names shorter than 15 characters.
             strSerialNumTemp &= txtCustomerName.Text.Trim.PadRight(32, " ").Substring(0, 15) 'Collect first 15 characters
-            strNewMFGData &= strSerialNumTemp.PadLeft(32, Chr(&H20))
+            strNewMFGData &= strSerialNumTemp.PadLeft(32, " "c)
 
             'Now convert each Character to Hex text by splitting it into its Msb and Lsb nibbles
             'The new Mfg data should overwrite the existing data.
@@ -215,27 +215,27 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
         Dim strFilename As String
 
         Try
-            strNewMFGData = Str(Val(My.Settings.LastSerialNumber.Trim) + 1).Trim & Chr(&H9)
-            strNewMFGData &= My.Settings.DealerNumber & Chr(&H9)
-            strNewMFGData &= txtMELMEZAProductNumber.Text & Chr(&H9)
+            strNewMFGData = Str(Val(My.Settings.LastSerialNumber.Trim) + 1).Trim & vbTab
+            strNewMFGData &= My.Settings.DealerNumber & vbTab
+            strNewMFGData &= txtMELMEZAProductNumber.Text & vbTab
             ' There is no tab here, so the next line continues this field. Dealer number, yymm dd,
             ' product number and serial form one field.
-            strNewMFGData &= My.Settings.DealerNumber & Mid(Now.Year.ToString, 3, 2) & Now.Month.ToString.PadLeft(2, Chr(&H30)) & Now.Day.ToString.PadLeft(2, Chr(&H30))
-            strNewMFGData &= txtMELMEZAProductNumber.Text & Str(Val(My.Settings.LastSerialNumber.Trim) + 1).Trim & Chr(&H9)
-            strNewMFGData &= txtEngineCabNumber.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtEngineRoadName.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtEngineName.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtPCBRevData.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtSoundFilename.Text.Trim & Chr(&H9)
-            strNewMFGData &= Str(Now.Year).Trim() & "/" & Str(Now.Month).Trim().PadLeft(2, "0") & "/" & Str(Now.Day).Trim().PadLeft(2, "0") + Chr(&H9)
-            strNewMFGData &= txtDSPFilename.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtCustomerName.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtAddress1.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtAddress2.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtCity.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtState.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtZip.Text.Trim & Chr(&H9)
-            strNewMFGData &= txtPhoneNumber.Text.Trim & Chr(&H9)
+            strNewMFGData &= My.Settings.DealerNumber & Mid(Now.Year.ToString, 3, 2) & Now.Month.ToString.PadLeft(2, "0"c) & Now.Day.ToString.PadLeft(2, "0"c)
+            strNewMFGData &= txtMELMEZAProductNumber.Text & Str(Val(My.Settings.LastSerialNumber.Trim) + 1).Trim & vbTab
+            strNewMFGData &= txtEngineCabNumber.Text.Trim & vbTab
+            strNewMFGData &= txtEngineRoadName.Text.Trim & vbTab
+            strNewMFGData &= txtEngineName.Text.Trim & vbTab
+            strNewMFGData &= txtPCBRevData.Text.Trim & vbTab
+            strNewMFGData &= txtSoundFilename.Text.Trim & vbTab
+            strNewMFGData &= Str(Now.Year).Trim() & "/" & Str(Now.Month).Trim().PadLeft(2, "0") & "/" & Str(Now.Day).Trim().PadLeft(2, "0") + vbTab
+            strNewMFGData &= txtDSPFilename.Text.Trim & vbTab
+            strNewMFGData &= txtCustomerName.Text.Trim & vbTab
+            strNewMFGData &= txtAddress1.Text.Trim & vbTab
+            strNewMFGData &= txtAddress2.Text.Trim & vbTab
+            strNewMFGData &= txtCity.Text.Trim & vbTab
+            strNewMFGData &= txtState.Text.Trim & vbTab
+            strNewMFGData &= txtZip.Text.Trim & vbTab
+            strNewMFGData &= txtPhoneNumber.Text.Trim & vbTab
             strNewMFGData &= txtEmail.Text.Trim
             strNewMFGData &= vbCrLf
             'strNewMFGData contains the complete engine data
