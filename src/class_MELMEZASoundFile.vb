@@ -157,8 +157,6 @@ Public Class class_MELMEZASoundFile
         Me.m_fileTrolley = CBool(ByteArray(34) And &H4)
 
         'Convert the contents of the file into characters
-        dataIndex = 0
-        x = 0
         Try
             For x = 0 To ByteArray.Length - 1
                 'Convert the bytes in each file into character Hex values

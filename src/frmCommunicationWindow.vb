@@ -160,7 +160,7 @@ Public Class frmCommunicationWindow
             Dim unlockterm As New class_TIUPassword
             Dim instring As String
 
-            Dim seednum As Integer
+            Dim h2Index As Integer
 
             Try
                 ' Drops input buffered since the last poll so ReadLine gets the reply to H2 rather
@@ -179,15 +179,15 @@ Public Class frmCommunicationWindow
                 instring = SerialPortAccess.ReadLine().Trim()
                 txtReceive.Text &= instring
 
-                ' IndexOf is zero-based and Mid is one-based, so seednum + 4 is the first
-                ' character after "H2 ". For "H2 abcd okay", seednum is 0 and Mid(instring, 4, 4)
+                ' IndexOf is zero-based and Mid is one-based, so h2Index + 4 is the first
+                ' character after "H2 ". For "H2 abcd okay", h2Index is 0 and Mid(instring, 4, 4)
                 ' gives "abcd".
-                seednum = instring.IndexOf("H2 ")
+                h2Index = instring.IndexOf("H2 ")
 
 
                 If instring.Contains("H2 ") And instring.EndsWith(" okay") Then
 
-                    password = unlockterm.CalculatePassword(Mid(instring, seednum + 4, 4))
+                    password = unlockterm.CalculatePassword(Mid(instring, h2Index + 4, 4))
 
                     ' Clears anything left after the H2 reply before H3 is sent.
                     SerialPortAccess.ReadExisting()

@@ -35,13 +35,4 @@ Partial Public Class frmSendingMfgDataToEngine
         My.Forms.mdiLoaderParent.EnableChoices(True)
     End Sub
 
-
-#Region "Private Members"
-
-
-
-    Private r As Integer
-
-#End Region
-
 End Class

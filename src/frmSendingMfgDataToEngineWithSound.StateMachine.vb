@@ -23,7 +23,7 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
         Static TotalSectorCount As Integer = 0
         Static TIU_Status_Message_Count As Integer = 0
         ' EE word number for the PS3 parameter write, 0 to 255.
-        Static eePromSectorNumber As Integer = 0
+        Static eeWordNumber As Integer = 0
         tmrStateMachine.Enabled = False
         ' AppStarting shows during each tick and Default is restored at the end. States with long
         ' exchanges switch to WaitCursor.
@@ -1245,30 +1245,30 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 tmrStateMachine.Interval = 1
 
                 'Set message on status bar
-                lblStatus.Text = "Sending HO Engine EE data using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(eePromSectorNumber).Trim.PadLeft(2, "0"c) & ")"
+                lblStatus.Text = "Sending HO Engine EE data using TIU on " & m_EngineSerialPortAccess.m_comPort.PortName & "   (" & Hex(eeWordNumber).Trim.PadLeft(2, "0"c) & ")"
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
 
                 Try
                     ' Get the appropriate hex startup address.
                     Dim eepromHoEngineOffset As Integer = &H8000
-                    If eePromSectorNumber > 127 Then
+                    If eeWordNumber > 127 Then
                         eepromHoEngineOffset = &HC000
                     End If
 
                     ' Get the next data word.
-                    Dim eepromHoEngineDataString As String = m_MELMEZASoundFileAccess.m_dataCharSet(eepromHoEngineOffset + (eePromSectorNumber And 127) * 2).ToString & m_MELMEZASoundFileAccess.m_dataCharSet(eepromHoEngineOffset + (eePromSectorNumber And 127) * 2 + 1).ToString
+                    Dim eepromHoEngineDataString As String = m_MELMEZASoundFileAccess.m_dataCharSet(eepromHoEngineOffset + (eeWordNumber And 127) * 2).ToString & m_MELMEZASoundFileAccess.m_dataCharSet(eepromHoEngineOffset + (eeWordNumber And 127) * 2 + 1).ToString
 
-                    m_EngineSerialPortAccess.WriteHOEngineEEParameters(eePromSectorNumber, eepromHoEngineDataString)
+                    m_EngineSerialPortAccess.WriteHOEngineEEParameters(eeWordNumber, eepromHoEngineDataString)
 
                     ' The word number advances only after a successful write, so a failure retries
                     ' the same word on the next tick. One word is sent per tick.
-                    pbSendData.Value = eePromSectorNumber
-                    eePromSectorNumber += 1
+                    pbSendData.Value = eeWordNumber
+                    eeWordNumber += 1
                     ' Resetting after word 255 means the count starts from 0 if this state is
                     ' entered again.
-                    If eePromSectorNumber > 255 Then
-                        eePromSectorNumber = 0
+                    If eeWordNumber > 255 Then
+                        eeWordNumber = 0
                         m_errorMsg = ""
                         m_stateRetryCount = RETRY_COUNT
                         'Goto next state
@@ -1504,14 +1504,14 @@ Partial Public Class frmSendingMfgDataToEngineWithSound
                 totalMinutes = CType(((time.Hours * 60) + time.Minutes), Double)
 
                 If okToCalcTime Then
-                    Dim temp As Double
+                    Dim minutesPer1KB As Double
                     ' Minutes per thousand of half m_maxCharAddress: 200 minutes over 800000 gives
                     ' 200 / 400 = 0.5. Averaging with the stored value gives the newest load half
                     ' the weight, so a stored 0.6 and 0.4 this time give 0.5.
-                    temp = totalMinutes / ((m_EngineSerialPortAccess.m_maxCharAddress / 2) / 1000)
+                    minutesPer1KB = totalMinutes / ((m_EngineSerialPortAccess.m_maxCharAddress / 2) / 1000)
 
                     ' Load time seems dependent on throttle and in motion... hard to calculate. Keep running average.
-                    My.Settings.Average1KBSendTimeInSec = (My.Settings.Average1KBSendTimeInSec + temp) / 2
+                    My.Settings.Average1KBSendTimeInSec = (My.Settings.Average1KBSendTimeInSec + minutesPer1KB) / 2
                 End If
                 MsgBox("Sending the Serial Number Data and the" & vbNewLine & "Sound File to the Engine is Complete!" & vbNewLine & vbNewLine & "Completed at: " & TimeOfDay.ToShortTimeString & vbNewLine & "Total time was " & totalMinutes.ToString & " minutes.", Microsoft.VisualBasic.MsgBoxStyle.Information)
 
