@@ -42,9 +42,9 @@ Public Class class_EngineSerialPort
     'Records kept in sector 0, byte addresses
     Private Const ODOMETER_ADDRESS As Integer = 7616
     Private Const CHRONO_ADDRESS As Integer = 7624
-    Private Const MFG_DATA_ADDRESS As Integer = 7634
-    Private Const MFG_DATA_LENGTH As Integer = 262
-    Private Const LOADER_DATA_ADDRESS As Integer = 7900  'Date 8, PC name 16, version 8, engine address 4
+    Public Const MFG_DATA_ADDRESS As Integer = 7634
+    Public Const MFG_DATA_LENGTH As Integer = 262
+    Public Const LOADER_DATA_ADDRESS As Integer = 7900  'Date 8, PC name 16, version 8, engine address 4
     Private Const CHECKSUM_ADDRESS As Integer = 16382    'Sum of sector 0's other bytes, low byte first
     Private Const READ_CHUNK As Integer = 4096
 

@@ -19,7 +19,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
-                    m_EngineSerialPortAccess.ReadDataString(7634, 262, readMfgData)
+                    m_EngineSerialPortAccess.ReadDataString(class_EngineSerialPort.MFG_DATA_ADDRESS, class_EngineSerialPort.MFG_DATA_LENGTH, readMfgData)
                     m_errorMsg = ""
                     m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.DISPLAY_MFG_DATA_STATE
@@ -50,7 +50,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                 clbStatus.Items.Insert(0, lblStatus.Text)
                 Me.Update()
                 Try
-                    m_EngineSerialPortAccess.ReadDataString(7900, 36, loaderData)
+                    m_EngineSerialPortAccess.ReadDataString(class_EngineSerialPort.LOADER_DATA_ADDRESS, 36, loaderData)
                     m_errorMsg = ""
                     m_stateRetryCount = RETRY_COUNT
                     m_PresentState = STATE_MACHINE.DISPLAY_LOADER_DATA_STATE

@@ -410,7 +410,7 @@ Partial Public Class frmSendingSNToEngineFromFile
                     Me.Cursor = Cursors.WaitCursor
                     ' The SN data is read before the sector read starts, so it is at hand when
                     ' MergeMfgData runs.
-                    m_EngineSerialPortAccess.ReadDataString(7634, 262, readMfgData)
+                    m_EngineSerialPortAccess.ReadDataString(class_EngineSerialPort.MFG_DATA_ADDRESS, class_EngineSerialPort.MFG_DATA_LENGTH, readMfgData)
                     m_errorMsg = ""
                     m_stateRetryCount = RETRY_COUNT
 
